@@ -1,0 +1,19 @@
+Imports Microsoft.Office.Interop
+Imports Microsoft.Office.Interop.Word
+Imports System.Runtime.InteropServices.Marshal
+
+''' <summary>
+''' Defines no Mark override, so grading comes from Q5Base.
+''' </summary>
+Public Class Q5_02
+    Inherits Q5Base
+
+    Dim logger As log4net.ILog = log4net.LogManager.GetLogger("LQ502")
+
+    Sub New()
+        MyBase.New()
+
+
+    End Sub
+
+End Class

@@ -1,0 +1,13 @@
+Imports Microsoft.Office.Interop
+''' <summary>
+''' Adds only its own logger; all other behaviour comes from Q5Base.
+''' </summary>
+Public Class Q5_34
+    Inherits Q5Base
+    Dim logger As log4net.ILog
+    Sub New()
+        MyBase.New()
+        logger = log4net.LogManager.GetLogger("LQ534")
+    End Sub
+
+End Class
