@@ -1,3 +1,5 @@
+<Assembly: log4net.Config.XmlConfigurator(ConfigFile:="log4net.config", Watch:=True)>
+
 Namespace My
     Partial Friend Class MyApplication
 
