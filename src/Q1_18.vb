@@ -12,12 +12,12 @@ Public Class Q1_18
     End Sub
 
     Public Overrides Sub BeforeProject(ByVal isTask As Boolean)
-        Dim p As WD.TaskPane = _Word.App.TaskPanes(WD.WdTaskPanes.wdTaskPaneSelectionPane)
+        Dim p As WD.TaskPane = _Word.App.TaskPanes(WD.WdTaskPanes.wdTaskPaneSelection)
 
         p.Visible = False
         _Word.App.ActiveWindow.View.Type = WD.WdViewType.wdPrintView
-        _Word.App.ActiveWindow.View.RevisionsBalloonSide = WD.WdRevisionsBalloonMargin.wdBalloonMarginRight
-        _Word.App.ActiveWindow.View.RevisionsFilter.Markup = WD.WdRevisionsMarkup.wdRevisionsMarkupBalloon
+        _Word.App.ActiveWindow.View.RevisionsBalloonSide = WD.WdRevisionsBalloonMargin.wdRightMargin
+        _Word.App.ActiveWindow.View.RevisionsFilter.Markup = WD.WdRevisionsMarkup.wdRevisionsMarkupAll
         _Word.App.CommandBars.ExecuteMso("ReviewShowOnlyCommentsAndFormattingInBaloons")
 
         Dim resourcesFolder As String = clsMosBase.GetResourcesFolderPath(1)

@@ -13,12 +13,12 @@ Public Class Q1_22
     ''' </summary>
     Public Overrides Sub BeforeProject(ByVal isTask As Boolean)
         If Not isTask Then Exit Sub
-        Dim p As WD.TaskPane = _Word.App.TaskPanes(WD.WdTaskPanes.wdTaskPaneSelectionPane)
+        Dim p As WD.TaskPane = _Word.App.TaskPanes(WD.WdTaskPanes.wdTaskPaneSelection)
 
         p.Visible = False
         _Word.App.ActiveWindow.View.Type = WD.WdViewType.wdPrintView
-        _Word.App.ActiveWindow.View.RevisionsBalloonSide = WD.WdRevisionsBalloonMargin.wdBalloonMarginRight
-        _Word.App.ActiveWindow.View.RevisionsFilter.Markup = WD.WdRevisionsMarkup.wdRevisionsMarkupBalloon
+        _Word.App.ActiveWindow.View.RevisionsBalloonSide = WD.WdRevisionsBalloonMargin.wdRightMargin
+        _Word.App.ActiveWindow.View.RevisionsFilter.Markup = WD.WdRevisionsMarkup.wdRevisionsMarkupAll
         _Word.App.ActiveWindow.View.ShowInsertionsAndDeletions = True
         clsCommon.DeleteRegValue(clsMos.OfficeSymbolKey, "SymbolMRU")
     End Sub

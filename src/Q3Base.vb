@@ -42,7 +42,7 @@ Public Class Q3Base
 
         ' Hiding the revisions pane and resetting the view and markup options gives every task the
         ' same starting display.
-        Dim taskPanel As Word.TaskPane = App.TaskPanes(Word.WdTaskPanes.wdTaskPaneRevisions)
+        Dim taskPanel As Word.TaskPane = App.TaskPanes(Word.WdTaskPanes.wdTaskPaneRevPaneFlex)
         taskPanel.Visible = False
 
         '印刷レイアウト表示に設定

@@ -38,7 +38,7 @@ Public Class Q3_05
                     ' Each pgBorders element must carry exactly one attribute, offsetFrom="page".
                     ' A missing attribute makes Value throw, which is graded as failure.
                     objResult.AddResult(parentnode.Attributes.Count = 1)
-                    objResult.AddResult(parentnode.Attributes.Item("w:offsetFrom").Value = "page")
+                    objResult.AddResult(parentnode.Attributes.ItemOf("w:offsetFrom").Value = "page")
 
                 Next
             End If

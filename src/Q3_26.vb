@@ -128,7 +128,7 @@ Public Class Q3_26
                     Dim unNodeIlvl As Xml.XmlNode = unNodePnumPr.SelectSingleNode("./w:ilvl", myNSMgr)
 
                     If Not IsNothing(unNodeIlvl) Then
-                        strLevel = unNodeIlvl.Attributes.Item("w:val").Value
+                        strLevel = unNodeIlvl.Attributes.ItemOf("w:val").Value
                     End If
 
                     '段落番号種別の取得
@@ -138,7 +138,7 @@ Public Class Q3_26
                     If Not IsNothing(unNodeNumId) Then
 
                         'OpenXMLは、それぞれの種類の段落番号を別の形式(領域)でもつため、種類を取得する処理が必要
-                        strNumType = unNodeNumId.Attributes.Item("w:val").Value
+                        strNumType = unNodeNumId.Attributes.ItemOf("w:val").Value
 
                     End If
 
@@ -193,7 +193,7 @@ Public Class Q3_26
                         Dim unNodeIlvl As Xml.XmlNode = unNodePnumPr.SelectSingleNode("./w:ilvl", myNSMgr)
 
                         If Not IsNothing(unNodeIlvl) Then
-                            strLevel = unNodeIlvl.Attributes.Item("w:val").Value
+                            strLevel = unNodeIlvl.Attributes.ItemOf("w:val").Value
                         End If
 
                         '段落番号種別の取得
@@ -201,7 +201,7 @@ Public Class Q3_26
                         Dim unNodeNumId As Xml.XmlNode = unNodePnumPr.SelectSingleNode("./w:numId", myNSMgr)
 
                         If Not IsNothing(unNodeNumId) Then
-                            strNumType = unNodeNumId.Attributes.Item("w:val").Value
+                            strNumType = unNodeNumId.Attributes.ItemOf("w:val").Value
                         End If
 
                         strLabel = getBulletImagedataTitle(strNumType, strLevel, myXmlDoc, myNSMgr)
@@ -230,5 +230,22 @@ Public Class Q3_26
 
         Return r.IsRight
 
+    End Function
+
+    ''' <summary>
+    ''' 段落番号 numId のレベル ilvl が画像の行頭文字なら、その画像のタイトル（v:imagedata の o:title）を返す。
+    ''' 番号定義（numbering.xml）を w:num → w:abstractNum の w:lvl → w:numPicBullet の順にたどる。無ければ ""。
+    ''' </summary>
+    Private Function getBulletImagedataTitle(ByVal numId As String, ByVal ilvl As String, ByVal xmlDoc As Xml.XmlDocument, ByVal nsMgr As Xml.XmlNamespaceManager) As String
+        Dim abstractNumId As Xml.XmlNode = xmlDoc.SelectSingleNode("//w:num[@w:numId='" & numId & "']/w:abstractNumId/@w:val", nsMgr)
+        If IsNothing(abstractNumId) Then Return ""
+
+        Dim picBulletId As Xml.XmlNode = xmlDoc.SelectSingleNode("//w:abstractNum[@w:abstractNumId='" & abstractNumId.Value & "']/w:lvl[@w:ilvl='" & ilvl & "']/w:lvlPicBulletId/@w:val", nsMgr)
+        If IsNothing(picBulletId) Then Return ""
+
+        Dim title As Xml.XmlNode = xmlDoc.SelectSingleNode("//w:numPicBullet[@w:numPicBulletId='" & picBulletId.Value & "']//v:imagedata/@o:title", nsMgr)
+        If IsNothing(title) Then Return ""
+
+        Return title.Value
     End Function
 End Class

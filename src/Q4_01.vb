@@ -15,7 +15,7 @@ Public Class Q4_01
     ''' <remarks></remarks>
     Public Overrides Sub BeforeProject(isTask As Boolean)
 
-        Dim taskPanel As Word.TaskPane = App.TaskPanes(Word.WdTaskPanes.wdTaskPaneRevisions)
+        Dim taskPanel As Word.TaskPane = App.TaskPanes(Word.WdTaskPanes.wdTaskPaneRevPaneFlex)
         taskPanel.Visible = False
 
         '印刷レイアウト表示に設定

@@ -21,7 +21,7 @@ Public Class Q4_35
     ''' 操作開始前動作
     ''' </summary>
     ''' <remarks></remarks>
-    Overrides Sub BeforeProject(Optional isTask As Boolean = False)
+    Overrides Sub BeforeProject(isTask As Boolean)
         ' Opening order: the working .docx first, then the .docx backup moved back into the study
         ' folder, then the original .doc.
         Dim options As Microsoft.Office.Interop.Word.Options
@@ -123,7 +123,7 @@ Public Class Q4_35
     ''' 操作終了後動作
     ''' </summary>
     ''' <remarks></remarks>
-    Overrides Sub AfterProject(Optional isTask As Boolean = False)
+    Overrides Sub AfterProject(isTask As Boolean)
 
         ' Saves under the document name, closes it, then moves the saved file to the backup folder
         ' so the study folder keeps no working copy.

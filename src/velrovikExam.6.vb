@@ -673,6 +673,7 @@ Partial Public Class velrovikExam
                 Catch ex As Exception
                     ''flagとして使用したが、すでに処理済みであることは調べられるので使用していない
                 End Try
+                _StartMenu.Exam.ExamExit_Click = True
 
                 Dim ci As Integer
                 For ci = 0 To _QuestContainerList.Count - 1
@@ -741,6 +742,7 @@ Partial Public Class velrovikExam
                 ' The progress bar shown by _ExamEnd stays up until the results screen has been
                 ' switched in.
                 _ProgressBarForm.Close()
+                _StartMenu.Exam.ExamExit_Click = False
 
                 Exit Sub
 

@@ -1,7 +1,6 @@
 Imports System.Threading
 Imports log4net
 Imports Microsoft.Office.Interop
-Imports Interop
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class velrovikExam

@@ -741,7 +741,9 @@ Public Class velrovikResult
                 Dim page = document.AddPage
 
                 '------------------------------------
-                Dim ximg = PdfSharp.Drawing.XImage.FromGdiPlusImage(MyBm)
+                Dim png As New MemoryStream
+                MyBm.Save(png, System.Drawing.Imaging.ImageFormat.Png)
+                Dim ximg = PdfSharp.Drawing.XImage.FromStream(New MemoryStream(png.ToArray()))
 
                 ' now two steps, create a new page, and render from your original to it
                 ' note: image size is in pixels, page size must be in points
