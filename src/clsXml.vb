@@ -15,16 +15,21 @@ Public Class clsXml
     End Sub
 
     ''' <summary>
-    ''' XML ファイルを読み込む
+    ''' XML ファイルを読み込む（読めなければ空の文書を返す）
     ''' </summary>
     ''' <param name="path">ファイルのパス</param>
-    ''' <param name="isCreate">True のときファイルが無ければ空の文書を返す</param>
+    ''' <param name="isCreate">True のときはファイルが無くてもよい（これから作るユーザーファイル）</param>
     Public Shared Function LoadXml(ByVal path As String, ByVal isCreate As Boolean) As XmlDocument
         Dim xmlDoc As New XmlDocument
         If isCreate AndAlso Not IO.File.Exists(path) Then
             Return xmlDoc
         End If
-        xmlDoc.Load(path)
+        Try
+            xmlDoc.Load(path)
+        Catch ex As Exception
+            log4net.LogManager.GetLogger("LC01").Error(ex.ToString)
+            Return New XmlDocument
+        End Try
         Return xmlDoc
     End Function
 

@@ -12,6 +12,7 @@ Public Class BaseTests
         ' Once the learner has saved the project as .docx, that file is the project's file.
         File.WriteAllText(Path.Combine(study, "mogi1-project7.docx"), "")
         Assert.Equal("mogi1-project7.docx", MOS2019.clsMosBase.ExamFileNameNew(study, "1-30.doc", 1, 7))
+        File.Delete(Path.Combine(study, "mogi1-project7.docx"))
     End Sub
 
     <Fact>
@@ -34,10 +35,15 @@ Public Class BaseTests
     End Sub
 
     <Fact>
-    Public Sub XmlLoadOfMissingFile()
-        Dim missing As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".xml")
-        Assert.Null(MOS2019.clsXml.GetRootNode(MOS2019.clsXml.LoadXml(missing, True)))
-        Assert.ThrowsAny(Of IOException)(Sub() MOS2019.clsXml.LoadXml(missing, False))
+    Public Sub XmlLoadOfMissingOrBrokenFileGivesNoRoot()
+        ' The random exam asks for the projects of exam ExamRandomNo, which has no file.
+        Dim categories As New MOS2019.clsExamQuestCategoryList()
+        Assert.True(categories.SetCategoryList(MOS2019.clsMosBase.ExamRandomNo))
+        Assert.Empty(categories.CategoryList)
+        Dim broken As String = Path.GetTempFileName()
+        File.WriteAllText(broken, "<root>")
+        Assert.Null(MOS2019.clsXml.GetRootNode(MOS2019.clsXml.LoadXml(broken, False)))
+        File.Delete(broken)
     End Sub
 
     <Fact>

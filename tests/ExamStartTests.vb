@@ -105,15 +105,9 @@ Public Class ExamStartTests
     Public Sub ExamEndGradesEveryTaskOfAProjectFromItsDocument()
         Dim exam As clsExam = _StartedExam(1)
         Dim tasks As List(Of clsExamQuest) = exam.QuestList.Where(Function(q) q.ProjectNo = 1).ToList()
-        Dim study As New clsMosBase.clsStudyFolder()
-        Assert.True(study.Clear())
         Dim categories As New clsExamQuestCategoryList()
         categories.SetCategoryList(1)
         Dim template As String = categories.GetCategory(1, False).Template
-        Dim office As clsOfficeWindow = Activator.CreateInstance(clsMos.GetOfficeType())
-        For Each quest As clsExamQuest In tasks
-            quest.OfficeResult.Initialize(Nothing, office, study.Path, quest, False, False, False)
-        Next
 
         ' The project's document as the exam bar leaves it in the study folder on finishing: the
         ' start document with task 1 done (line spacing of its 2nd and 3rd paragraphs).
@@ -123,18 +117,20 @@ Public Class ExamStartTests
             paragraph.SetAttribute("LineSpacingRule", CInt(Microsoft.Office.Interop.Word.WdLineSpacing.wdLineSpaceExactly))
             paragraph.SetAttribute("LineSpacing", 20)
         Next
-        document.Save(Path.Combine(study.Path, template))
+        document.Save(Path.Combine(StudyFolderPath(), template))
 
         ' _ExamEnd: the project's document reopened from the study folder, the project's first
         ' task before and after it, every task graded in between.
-        office.OpenOffice(tasks(0).OfficeResult.StudyCurrentFolderPath, False)
-        Assert.True(office.OpenFile(Path.Combine(study.Path, clsMosBase.ExamFileNameNew(study.Path, tasks(0).FileName, 1, tasks(0).ProjectNo))))
+        Dim word As clsWordWindow = OpenWord(Path.Combine(StudyFolderPath(), clsMosBase.ExamFileNameNew(StudyFolderPath(), tasks(0).FileName, 1, tasks(0).ProjectNo)))
+        For Each quest As clsExamQuest In tasks
+            quest.OfficeResult.Initialize(Nothing, word, StudyFolderPath(), quest, False, False, False)
+        Next
         tasks(0).OfficeResult.BeforeProject(False)
         For Each quest As clsExamQuest In tasks
             quest.OfficeResult.SetMark(False)
         Next
         tasks(0).OfficeResult.AfterProject(False)
-        office.CloseOffice(False)
+        word.CloseOffice(False)
 
         Assert.Equal(clsResult.ResultTypes.Right, tasks(0).Result)
         Assert.All(tasks.Skip(1), Sub(q) Assert.Equal(clsResult.ResultTypes.Miss, q.Result))
