@@ -81,10 +81,7 @@ Public Class ExamDataTests
         Dim categories As MOS2019.clsExamQuestCategoryList = LoadCategories(examNo)
         Dim study As New MOS2019.clsMosBase.clsStudyFolder()
         Assert.True(study.Open())
-        Dim word As New MOS2019.clsWordWindow()
-        ' Under Mono the search for Word's window fails after Word has started.
-        word.OpenOffice(study.Path, False)
-        Assert.NotNull(word.App)
+        Dim word As MOS2019.clsWordWindow = Nothing
         Try
             For Each quest As MOS2019.clsExamQuest In exam.QuestList
                 ' A task asked alone works on its own file, a project on the project's file, which
@@ -95,7 +92,11 @@ Public Class ExamDataTests
                     Assert.True(quest.MakeTempFile(False, name))
                     Assert.True(quest.MakeExamFile(study.Path, name))
                     Dim studyFile As String = Path.Combine(study.Path, name)
-                    Assert.True(word.OpenFile(studyFile), name)
+                    If word Is Nothing Then
+                        word = OpenWord(studyFile)
+                    Else
+                        Assert.True(word.OpenFile(studyFile), name)
+                    End If
                     Assert.Equal(name, word.App.ActiveDocument.Name)
                     Assert.True(word.App.ActiveDocument.Paragraphs.Count > 1, name)
                 Next
@@ -105,8 +106,9 @@ Public Class ExamDataTests
                 End If
             Next
         Finally
-            word.CloseOffice(False)
+            If word IsNot Nothing Then word.CloseOffice(False)
             study.Clear()
+            Directory.Delete(Path.GetDirectoryName(MOS2019.clsMosBase.ExamTempFolderPath(examNo, 1)), True)
         End Try
     End Sub
 
