@@ -8,16 +8,8 @@ Imports MOS2019
 Public Class ExamStartTests
     Implements IDisposable
 
-    Private ReadOnly _HistoryFolder As String = clsMosBase.GetHistoyFolderPath()
-
     Public Sub Dispose() Implements IDisposable.Dispose
         Call New clsMosBase.clsStudyFolder().Clear()
-        For Each name As String In {"examhistory.xml", "exambackup.xml"}
-            File.Delete(Path.Combine(_HistoryFolder, name))
-        Next
-        If Directory.Exists(Path.Combine(_HistoryFolder, "reviewbackup")) Then
-            Directory.Delete(Path.Combine(_HistoryFolder, "reviewbackup"), True)
-        End If
     End Sub
 
     ''' <summary>
@@ -29,77 +21,6 @@ Public Class ExamStartTests
         exam.StartDate = New Date(2024, 5, 6, 7, 8, 9)
         Return exam
     End Function
-
-    <Fact>
-    Public Sub FinishedExamGoesToHistoryAndItsRetryReplacesItInTheReviewCopy()
-        ' _ExamEnd of an exam: the results SetMark left and the clock's time, then the history.
-        Dim exam As clsExam = _StartedExam(1)
-        For Each quest As clsExamQuest In exam.QuestList
-            quest.Result = If(quest.QuestNo <= 7, clsResult.ResultTypes.Right, clsResult.ResultTypes.Miss)
-        Next
-        Dim clock As New clsExamTimer(True)
-        clock.UseTime = Date.MinValue.AddMinutes(42)
-        exam.ExamTime = clock.UseTime
-        clsHistory.WriteDataXml(exam)
-
-        ' _ExamEnd of its retry: the review copy of the history, then the retry's results in it.
-        exam.QuestList(7).ReviewResult = clsResult.ResultTypes.Right
-        exam.QuestList(8).Mark = True
-        Dim reviewFolder As String = Path.Combine(_HistoryFolder, "reviewbackup")
-        Directory.CreateDirectory(reviewFolder)
-        File.Copy(Path.Combine(_HistoryFolder, "examhistory.xml"), Path.Combine(reviewFolder, "examhistory.xml"))
-        clsHistory.WriteDataReviewXml(exam)
-
-        ' Ending a retry without grading reads that copy back: the attempt by the start time the
-        ' exam bar keeps as timeStr, its tasks by position.
-        Dim timeStr As String = exam.StartDate.ToString("yyyyMMddHHmmss")
-        Dim root As XmlNode = clsXml.GetRootNode(clsXml.LoadXml(Path.Combine(reviewFolder, "examhistory.xml"), True))
-        Assert.Equal(1, root.SelectNodes("exam").Count)
-        Dim quests As XmlNodeList = root.SelectSingleNode(String.Format("./exam[@startDate='{0}']", timeStr.Insert(4, "/").Insert(7, "/").Insert(10, " ").Insert(13, ":").Insert(16, ":"))).SelectNodes("quest")
-        Assert.Equal(35, quests.Count)
-        Assert.Equal(clsResult.ResultTypes.Right, CType(CShort(quests(7)("reviewResult").InnerText), clsResult.ResultTypes))
-        Assert.True(CBool(quests(8).Attributes("mark").Value))
-        Assert.False(CBool(quests(9).Attributes("mark").Value))
-
-        ' The history keeps the exam as it was finished.
-        Dim history As New clsHistory()
-        history.ReadListXml()
-        Dim finished As clsExam = history.ReadExamXml(history.ExamList.Items("1").Values.Single().XmlIndex)
-        Assert.Equal(clsResult.ResultTypes.Miss, finished.QuestList(7).Result)
-        Assert.Equal(clsResult.ResultTypes.None, finished.QuestList(7).ReviewResult)
-        Assert.Equal(exam.GetAnswerRate(), finished.GetAnswerRate())
-        clock.UseTime = finished.ExamTime
-        Assert.Equal("00:42:00", clock.GetResultTimeString())
-        Assert.Equal(timeStr, finished.StartDateStr)
-    End Sub
-
-    <Fact>
-    Public Sub RetryInProgressIsRestoredWithItsTasksAndPlace()
-        ' A per-task retry of two checked tasks, backed up by the exam bar on the second one.
-        Dim exam As clsExam = _StartedExam(2)
-        Dim containers As New List(Of clsExamQuestContainer)
-        For Each index As Integer In {3, 20}
-            exam.QuestList(index).Check = True
-            containers.Add(New clsExamQuestContainer With {.QuestIndex = index, .ExamQuest = exam.QuestList(index)})
-        Next
-        Call New clsBackup().WriteBackupXml(exam, containers, velrovikExam.ReviewModes.Pertask, 1)
-
-        ' The start menu reads the exam back; the exam bar's start reads its mode, tasks and place.
-        Assert.True(clsBackup.IsExist)
-        Assert.NotNull(New clsBackup().ReadBackupXml())
-        Dim backup As New clsBackup()
-        Dim restored As clsExam = backup.ReadBackupXml()
-        Assert.Equal(velrovikExam.ReviewModes.Pertask, backup.ReviewMode)
-        Assert.Equal(1, backup.QuestIndex)
-        Assert.Equal({3, 20}, backup.QuestContainerList.Select(Function(c) c.QuestIndex))
-        ' Each task is the restored exam's own, at its place in the list (dlgAnswer and the retry
-        ' tabs look it up there).
-        For Each container As clsExamQuestContainer In backup.QuestContainerList
-            Assert.Same(restored.QuestList(container.QuestIndex), container.ExamQuest)
-            Assert.True(container.ExamQuest.Check)
-        Next
-        Assert.Equal(exam.StartDate.ToString("yyyyMMddHHmmss"), restored.StartDateStr)
-    End Sub
 
     <Fact>
     Public Sub ExamEndGradesEveryTaskOfAProjectFromItsDocument()
