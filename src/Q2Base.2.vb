@@ -1,10 +1,8 @@
-Imports Microsoft.Office.Interop
-
 Partial Public Class Q2Base
 
     ''' <summary>
     ''' 問題7～11（箇条書きのあるプロジェクト）の前処理。リストギャラリのファイルを削除し、
-    ''' 変更履歴をシンプル表示・最終版、吹き出しを右余白にする。
+    ''' 変更履歴の表示は Proj01_BeforeProject と同じにする（シンプル表示・最終版、吹き出しは右余白）。
     ''' </summary>
     Private Sub Proj01201805_BeforeProject()
         Dim strListGalFileName As String = clsWordQuest.GetListGalFileName()
@@ -12,11 +10,7 @@ Partial Public Class Q2Base
             IO.File.Delete(strListGalFileName)
         End If
 
-        With _Word.App.ActiveWindow.View.RevisionsFilter
-            .Markup = Word.WdRevisionsMarkup.wdRevisionsMarkupSimple
-            .View = Word.WdRevisionsView.wdRevisionsViewFinal
-        End With
-        _Word.App.ActiveWindow.View.RevisionsBalloonSide = Word.WdRevisionsBalloonMargin.wdRightMargin
+        Proj01_BeforeProject()
     End Sub
 
 End Class

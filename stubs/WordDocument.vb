@@ -110,15 +110,13 @@ Namespace Microsoft.Office.Interop.Word
 
         Public ReadOnly Property ListParagraphs As ListParagraphs
             Get
-                Dim story As Story = Main
-                Return New ListParagraphs(Function() story.Layout.Paras.Where(Function(p) Attr.Int(Attr.Resolve(p.Element, "ListFormat.ListType")) <> 0).Select(Function(p) New Paragraph(story, p.Element)).ToList)
+                Return New ListParagraphs(Function() Main.Layout.Paras.Where(Function(p) Attr.Int(Attr.Resolve(p.Element, "ListFormat.ListType")) <> 0).Select(Function(p) New Paragraph(Main, p.Element)).ToList)
             End Get
         End Property
 
         Public ReadOnly Property Tables As Tables
             Get
-                Dim story As Story = Main
-                Return New Tables(Function() story.Layout.Tables.Select(Function(t) New Table(story, t.Element)).ToList)
+                Return New Tables(Function() Main.Layout.Tables.Select(Function(t) New Table(Main, t.Element)).ToList)
             End Get
         End Property
 
@@ -137,23 +135,20 @@ Namespace Microsoft.Office.Interop.Word
 
         Public ReadOnly Property InlineShapes As InlineShapes
             Get
-                Dim story As Story = Main
-                Return New InlineShapes(Function() story.Layout.InlineShapes.Select(Function(s) New InlineShape(story, s.Element)).ToList)
+                Return New InlineShapes(Function() Main.Layout.InlineShapes.Select(Function(s) New InlineShape(Main, s.Element)).ToList)
             End Get
         End Property
 
         ''' <summary>本文に固定された浮動図形</summary>
         Public ReadOnly Property Shapes As Shapes
             Get
-                Dim story As Story = Main
-                Return New Shapes(Function() story.Layout.Shapes.Select(Function(s) New Shape(s.Element)).ToList)
+                Return New Shapes(Function() Main.Layout.Shapes.Select(Function(s) New Shape(s.Element)).ToList)
             End Get
         End Property
 
         Public ReadOnly Property Comments As Comments
             Get
-                Dim story As Story = Main
-                Return New Comments(Function() story.Layout.Comments.Select(Function(c) New Comment(story, c.Element)).ToList)
+                Return New Comments(Function() Main.Layout.Comments.Select(Function(c) New Comment(Main, c.Element)).ToList)
             End Get
         End Property
 
@@ -165,22 +160,19 @@ Namespace Microsoft.Office.Interop.Word
 
         Public ReadOnly Property Footnotes As Footnotes
             Get
-                Dim story As Story = Main
-                Return New Footnotes(Function() story.Layout.Footnotes.Select(Function(n) New Footnote(story, n.Element)).ToList)
+                Return New Footnotes(Function() Main.Layout.Footnotes.Select(Function(n) New Footnote(Main, n.Element)).ToList)
             End Get
         End Property
 
         Public ReadOnly Property Endnotes As Endnotes
             Get
-                Dim story As Story = Main
-                Return New Endnotes(Function() story.Layout.Endnotes.Select(Function(n) New Endnote(story, n.Element)).ToList)
+                Return New Endnotes(Function() Main.Layout.Endnotes.Select(Function(n) New Endnote(Main, n.Element)).ToList)
             End Get
         End Property
 
         Public ReadOnly Property TablesOfContents As TablesOfContents
             Get
-                Dim story As Story = Main
-                Return New TablesOfContents(Function() story.Layout.Tocs.Select(Function(t) New TableOfContents(story, t.Element)).ToList)
+                Return New TablesOfContents(Function() Main.Layout.Tocs.Select(Function(t) New TableOfContents(Main, t.Element)).ToList)
             End Get
         End Property
 
@@ -259,42 +251,33 @@ Namespace Microsoft.Office.Interop.Word
 
     ''' <summary>セクション。ファイルの section 要素（セクションがなければ document 要素）</summary>
     Public Class Section
-        Private ReadOnly _Story As Story
-        Private ReadOnly _El As XmlElement
+        Inherits StoryPart
 
         Friend Sub New(story As Story, el As XmlElement)
-            _Story = story
-            _El = el
+            MyBase.New(story, el)
         End Sub
-
-        Public ReadOnly Property Range As Range
-            Get
-                Dim s As Span = _Story.Layout.SpanOf(_El)
-                Return New Range(_Story, s.Start, s.End)
-            End Get
-        End Property
 
         Public ReadOnly Property PageSetup As PageSetup
             Get
-                Return New PageSetup(_El)
+                Return New PageSetup(El)
             End Get
         End Property
 
         Public ReadOnly Property Borders As Borders
             Get
-                Return New Borders(_El)
+                Return New Borders(El)
             End Get
         End Property
 
         Public ReadOnly Property Headers As HeadersFooters
             Get
-                Return New HeadersFooters(_Story.Doc, _El, "header")
+                Return New HeadersFooters(Story.Doc, El, "header")
             End Get
         End Property
 
         Public ReadOnly Property Footers As HeadersFooters
             Get
-                Return New HeadersFooters(_Story.Doc, _El, "footer")
+                Return New HeadersFooters(Story.Doc, El, "footer")
             End Get
         End Property
     End Class
@@ -500,7 +483,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public ReadOnly Property Range As Range
             Get
-                Return New Range(_Story, 0, _Story.ContentEnd)
+                Return _Story.Content
             End Get
         End Property
 
@@ -520,27 +503,23 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class Footnote
-        Private ReadOnly _Main As Story
-        Private ReadOnly _El As XmlElement
+        Inherits StoryPart
 
         Friend Sub New(main As Story, el As XmlElement)
-            _Main = main
-            _El = el
+            MyBase.New(main, el)
         End Sub
 
         ''' <summary>注の本文（最後の段落記号を除く）</summary>
-        Public ReadOnly Property Range As Range
+        Public Overrides ReadOnly Property Range As Range
             Get
-                Dim story As Story = _Main.Doc.StoryOf(_El)
-                Return New Range(story, 0, story.ContentEnd)
+                Return Story.Doc.StoryOf(El).Content
             End Get
         End Property
 
         ''' <summary>本文中の参照記号（Chr(2)）</summary>
         Public ReadOnly Property Reference As Range
             Get
-                Dim s As Span = _Main.Layout.SpanOf(_El)
-                Return New Range(_Main, s.Start, s.End)
+                Return Story.RangeOf(El)
             End Get
         End Property
     End Class
@@ -605,28 +584,23 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class Comment
-        Inherits Held
-
-        Private ReadOnly _Main As Story
+        Inherits StoryPart
 
         Friend Sub New(main As Story, el As XmlElement)
-            MyBase.New(el, "")
-            _Main = main
+            MyBase.New(main, el)
         End Sub
 
         ''' <summary>コメントの本文</summary>
-        Public ReadOnly Property Range As Range
+        Public Overrides ReadOnly Property Range As Range
             Get
-                Dim story As Story = _Main.Doc.StoryOf(El)
-                Return New Range(story, 0, story.ContentEnd)
+                Return Story.Doc.StoryOf(El).Content
             End Get
         End Property
 
         ''' <summary>コメントが付いている本文の範囲</summary>
         Public ReadOnly Property Scope As Range
             Get
-                Dim s As Span = _Main.Layout.SpanOf(El)
-                Return New Range(_Main, s.Start, s.End)
+                Return Story.RangeOf(El)
             End Get
         End Property
 
@@ -675,7 +649,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public ReadOnly Property Range As Range
             Get
-                Return New Range(_Story, _Span.Start, _Span.End)
+                Return _Story.RangeOf(_Span)
             End Get
         End Property
 
@@ -695,21 +669,11 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class TableOfContents
-        Inherits Held
-
-        Private ReadOnly _Story As Story
+        Inherits StoryPart
 
         Friend Sub New(story As Story, el As XmlElement)
-            MyBase.New(el, "")
-            _Story = story
+            MyBase.New(story, el)
         End Sub
-
-        Public ReadOnly Property Range As Range
-            Get
-                Dim s As Span = _Story.Layout.SpanOf(El)
-                Return New Range(_Story, s.Start, s.End)
-            End Get
-        End Property
 
         Public ReadOnly Property UpperHeadingLevel As Integer
             Get
@@ -831,13 +795,10 @@ Namespace Microsoft.Office.Interop.Word
 
     ''' <summary>行内の図または SmartArt（本文では "/"）</summary>
     Public Class InlineShape
-        Inherits Held
-
-        Private ReadOnly _Story As Story
+        Inherits StoryPart
 
         Friend Sub New(story As Story, el As XmlElement)
-            MyBase.New(el, "")
-            _Story = story
+            MyBase.New(story, el)
         End Sub
 
         Public ReadOnly Property Type As WdInlineShapeType
@@ -861,13 +822,6 @@ Namespace Microsoft.Office.Interop.Word
         Public ReadOnly Property AlternativeText As String
             Get
                 Return S("AlternativeText")
-            End Get
-        End Property
-
-        Public ReadOnly Property Range As Range
-            Get
-                Dim sp As Span = _Story.Layout.SpanOf(El)
-                Return New Range(_Story, sp.Start, sp.End)
             End Get
         End Property
 
@@ -1104,7 +1058,8 @@ Namespace WordStandIn
         End Sub
 
         ''' <summary>範囲について解決した値用。範囲内で値が混在するとき read は Nothing を返す</summary>
-        Friend Sub New(read As Func(Of String, String), prefix As String)
+        Friend Sub New(read As Func(Of String, String), prefix As String, Optional el As XmlElement = Nothing)
+            Me.El = el
             Me.Read = read
             Me.Prefix = prefix
         End Sub
@@ -1131,6 +1086,29 @@ Namespace WordStandIn
             Dim v As String = Read(Prefix & name)
             Return If(v Is Nothing, Attr.Undefined, If(Attr.Bool(v), -1, 0))
         End Function
+    End Class
+
+    ''' <summary>ストーリーの中の一つの要素（セクション、段落、表、注など）。Range はその要素の部分</summary>
+    Public MustInherit Class StoryPart
+        Inherits Held
+
+        Friend ReadOnly Story As Story
+
+        Friend Sub New(story As Story, el As XmlElement)
+            MyBase.New(el, "")
+            Me.Story = story
+        End Sub
+
+        Friend Sub New(story As Story, el As XmlElement, read As Func(Of String, String))
+            MyBase.New(read, "", el)
+            Me.Story = story
+        End Sub
+
+        Public Overridable ReadOnly Property Range As Microsoft.Office.Interop.Word.Range
+            Get
+                Return Story.RangeOf(El)
+            End Get
+        End Property
     End Class
 
     ''' <summary>1 から数えるコレクション（Count、既定の Item、For Each）。要素は参照のたびに求める</summary>

@@ -292,16 +292,26 @@ Namespace WordStandIn
             End Get
         End Property
 
-        ''' <summary>注・コメントの範囲は最後の段落記号を含まない</summary>
-        Public ReadOnly Property ContentEnd As Integer
+        ''' <summary>ストーリー全体の範囲。注・コメントの範囲は最後の段落記号を含まない</summary>
+        Public ReadOnly Property Content As Microsoft.Office.Interop.Word.Range
             Get
+                Dim length As Integer = Layout.Text.Length
                 Select Case Root.LocalName
                     Case "footnote", "endnote", "comment"
-                        Return Layout.Text.Length - 1
+                        length -= 1
                 End Select
-                Return Layout.Text.Length
+                Return New Microsoft.Office.Interop.Word.Range(Me, 0, length)
             End Get
         End Property
+
+        ''' <summary>要素 el の部分の範囲</summary>
+        Public Function RangeOf(el As XmlElement) As Microsoft.Office.Interop.Word.Range
+            Return RangeOf(Layout.SpanOf(el))
+        End Function
+
+        Public Function RangeOf(s As Span) As Microsoft.Office.Interop.Word.Range
+            Return New Microsoft.Office.Interop.Word.Range(Me, s.Start, s.End)
+        End Function
 
         ''' <summary>位置 pos の前（そこにある r または段落の中）に文字列を挿入する。指定があれば挿入の履歴とする</summary>
         Public Sub Insert(pos As Integer, text As String, tracked As Boolean)
@@ -393,6 +403,12 @@ Namespace WordStandIn
         ''' <summary>Word の整数の真偽値（真は -1）</summary>
         Public Function IntBool(el As XmlElement, name As String) As Integer
             Return If(Bool(el, name), -1, 0)
+        End Function
+
+        ''' <summary>値がすべて同じならその値、混在していれば（値がなくても）mixed</summary>
+        Public Function Common(Of T)(values As IEnumerable(Of T), mixed As T) As T
+            Dim distinct As List(Of T) = values.Distinct.ToList
+            Return If(distinct.Count = 1, distinct(0), mixed)
         End Function
 
         Public Sub SetValue(el As XmlElement, name As String, value As Object)

@@ -229,16 +229,12 @@ Namespace WordStandIn
                                 target.Add(Run(e, New XElement(W + (e.LocalName & "Reference"), New XAttribute(W + "id", ctx.NextId))))
                             Case "sym"
                                 target.Add(Run(e, New XElement(W + "sym", New XAttribute(W + "font", e.GetAttribute("Font")), New XAttribute(W + "char", e.GetAttribute("Char")))))
-                            Case "inlineShape"
+                            Case "inlineShape", "shape"
                                 ctx.NextId += 1
-                                target.Add(Run(e, New XElement(W + "drawing", New XElement(WP + "inline",
+                                Dim inline As Boolean = e.LocalName = "inlineShape"
+                                target.Add(Run(e, New XElement(W + "drawing", New XElement(WP + If(inline, "inline", "anchor"),
                                     New XElement(WP + "docPr", New XAttribute("id", ctx.NextId), New XAttribute("name", e.GetAttribute("Name")), New XAttribute("descr", e.GetAttribute("AlternativeText"))),
-                                    Graphic(e, Attr.Int(e, "Type") = 3)))))
-                            Case "shape"
-                                ctx.NextId += 1
-                                target.Add(Run(e, New XElement(W + "drawing", New XElement(WP + "anchor",
-                                    New XElement(WP + "docPr", New XAttribute("id", ctx.NextId), New XAttribute("name", e.GetAttribute("Name")), New XAttribute("descr", e.GetAttribute("AlternativeText"))),
-                                    Graphic(e, Attr.Int(e, "Type") = 13)))))
+                                    Graphic(e, Attr.Int(e, "Type") = If(inline, 3, 13))))))
                         End Select
                 End Select
             Next

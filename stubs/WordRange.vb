@@ -122,10 +122,7 @@ Namespace Microsoft.Office.Interop.Word
                 For k As Integer = _Start To last
                     sources.Add(lay.Src(k))
                 Next
-                Return New Font(Function(n)
-                                    Dim values As List(Of String) = sources.Select(Function(e) FontValue(e, n)).Distinct.ToList
-                                    Return If(values.Count = 1, values(0), Nothing)
-                                End Function)
+                Return New Font(Function(n) Attr.Common(sources.Select(Function(e) FontValue(e, n)), Nothing))
             End Get
         End Property
 
@@ -201,8 +198,7 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
 
         Private Function Common(name As String) As Single
-            Dim values As List(Of Single) = Items.Select(Function(p) p.N(name)).Distinct.ToList
-            Return If(values.Count = 1, values(0), Attr.Undefined)
+            Return Attr.Common(Items.Select(Function(p) p.N(name)), Attr.Undefined)
         End Function
 
         Public ReadOnly Property LineSpacing As Single
@@ -228,23 +224,11 @@ Namespace Microsoft.Office.Interop.Word
 
     ''' <summary>段落（p 要素、行内のセル、または行末記号）。書式は祖先の要素とスタイルをたどって決める</summary>
     Public Class Paragraph
-        Inherits Held
-
-        Private ReadOnly _Story As Story
-        Private ReadOnly _El As XmlElement
+        Inherits StoryPart
 
         Friend Sub New(story As Story, el As XmlElement)
-            MyBase.New(Function(n) If(Attr.Resolve(el, n), ""), "")
-            _Story = story
-            _El = el
+            MyBase.New(story, el, Function(n) If(Attr.Resolve(el, n), ""))
         End Sub
-
-        Public ReadOnly Property Range As Range
-            Get
-                Dim s As Span = _Story.Layout.SpanOf(_El)
-                Return New Range(_Story, s.Start, s.End)
-            End Get
-        End Property
 
         Public ReadOnly Property Alignment As WdParagraphAlignment
             Get
@@ -304,8 +288,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public ReadOnly Property Alignment As WdParagraphAlignment
             Get
-                Dim values As List(Of Integer) = _Paras.Select(Function(p) Attr.Int(Attr.Resolve(p, "Alignment"))).Distinct.ToList
-                Return If(values.Count = 1, values(0), Attr.Undefined)
+                Return Attr.Common(_Paras.Select(Function(p) Attr.Int(Attr.Resolve(p, "Alignment"))), Attr.Undefined)
             End Get
         End Property
     End Class
@@ -485,27 +468,15 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class Table
-        Inherits Held
-
-        Private ReadOnly _Story As Story
+        Inherits StoryPart
 
         Friend Sub New(story As Story, el As XmlElement)
-            MyBase.New(el, "")
-            _Story = story
+            MyBase.New(story, el)
         End Sub
-
-        Public ReadOnly Property Range As Range
-            Get
-                Dim s As Span = _Story.Layout.SpanOf(El)
-                Return New Range(_Story, s.Start, s.End)
-            End Get
-        End Property
 
         Public ReadOnly Property Rows As Rows
             Get
-                Dim story As Story = _Story
-                Dim table As XmlElement = El
-                Return New Rows(Function() Layout.Children(table, "tr").Select(Function(r) New Row(story, r)).ToList)
+                Return New Rows(Function() Layout.Children(El, "tr").Select(Function(r) New Row(Story, r)).ToList)
             End Get
         End Property
 
@@ -560,19 +531,16 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class Row
-        Inherits Held
-
-        Private ReadOnly _Story As Story
+        Inherits StoryPart
 
         Friend Sub New(story As Story, el As XmlElement)
-            MyBase.New(el, "")
-            _Story = story
+            MyBase.New(story, el)
         End Sub
 
-        Public ReadOnly Property Range As Range
+        ''' <summary>行のセルと行末記号（要素の位置は行末記号の段落）</summary>
+        Public Overrides ReadOnly Property Range As Range
             Get
-                Dim s As Span = _Story.Layout.Rows.First(Function(r) r.Element Is El)
-                Return New Range(_Story, s.Start, s.End)
+                Return Story.RangeOf(Story.Layout.Rows.First(Function(r) r.Element Is El))
             End Get
         End Property
 
@@ -624,21 +592,11 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class Cell
-        Inherits Held
-
-        Private ReadOnly _Story As Story
+        Inherits StoryPart
 
         Friend Sub New(story As Story, el As XmlElement)
-            MyBase.New(el, "")
-            _Story = story
+            MyBase.New(story, el)
         End Sub
-
-        Public ReadOnly Property Range As Range
-            Get
-                Dim s As Span = _Story.Layout.SpanOf(El)
-                Return New Range(_Story, s.Start, s.End)
-            End Get
-        End Property
 
         Public ReadOnly Property Width As Single
             Get
