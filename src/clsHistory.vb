@@ -58,7 +58,7 @@ Public Class clsHistory
     End Function
 
     ''' <summary>
-    ''' 終了した試験を履歴に追加する
+    ''' 終了した試験を履歴に追加し、その試験の履歴フォルダ（見直し用ファイルの置き場）を作る
     ''' </summary>
     Public Shared Sub WriteDataXml(ByVal exam As clsExam)
         Dim doc As XmlDocument = clsXml.LoadXml(_GetFilePath(), True)
@@ -68,21 +68,25 @@ Public Class clsHistory
             doc.AppendChild(doc.CreateElement("root"))
         End If
         clsXml.GetRootNode(doc).AppendChild(exam.GetResultXml(doc, False))
-        Directory.CreateDirectory(clsMosBase.GetHistoyFolderPath())
+        Directory.CreateDirectory(Path.Combine(clsMosBase.GetHistoyFolderPath(), exam.StartDate.ToString("yyyyMMddHHmmss")))
         doc.Save(_GetFilePath())
     End Sub
 
     ''' <summary>
-    ''' 再挑戦の結果を、履歴コピーの同じ開始日時の試験と置き換える
+    ''' 再挑戦の結果を、履歴コピーの同じ開始日時の試験と置き換える（コピーに無ければ加える）
     ''' </summary>
     Public Shared Sub WriteDataReviewXml(ByVal exam As clsExam)
         Dim doc As XmlDocument = clsXml.LoadXml(_GetReviewFilePath(), False)
         Dim root As XmlNode = clsXml.GetRootNode(doc)
         Dim newNode As XmlElement = exam.GetResultXml(doc, True)
-        ' 再挑戦の前に履歴をコピーしてあるので、同じ試験が必ずある
+        ' コピーは無い時にだけ作られるので、前の回に残ったコピーにはこの試験が無いことがある
         Dim oldNode As XmlNode = root.SelectSingleNode(String.Format("./exam[@startDate='{0}']", newNode.GetAttribute("startDate")))
 
-        root.ReplaceChild(newNode, oldNode)
+        If IsNothing(oldNode) Then
+            root.AppendChild(newNode)
+        Else
+            root.ReplaceChild(newNode, oldNode)
+        End If
         doc.Save(_GetReviewFilePath())
     End Sub
 

@@ -67,6 +67,13 @@ Partial Public Class velrovikExam
             lblTitle.Text = String.Format("第{0}回模擬試験", _StartMenu.Exam.ExamNo)
         End If
         Label2.Visible = IsReview
+        ' 時間を計らない試験ではタイマーを表示しない
+        If _StartMenu.Exam.NoUseTimeCount Then
+            lblTime.Visible = False
+            TimeBorder.Visible = False
+        End If
+        ' 問題文の表示先。setTextWithUnderLine はここにある TextBlock を作り直して問題文を表示する
+        labelBase.Child = createText(createTextBlock())
 
         ' 復元時の退避ファイルには中断前のユーザー設定が残っている
         If Not isRestore Then

@@ -57,7 +57,7 @@ Partial Class velrovikPrintResult
         'lblTitle
         '
         Me.lblTitle.Font = New System.Drawing.Font("ＭＳ ゴシック", 16.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblTitle.Location = New System.Drawing.Point(20, 20)
+        Me.lblTitle.Location = New System.Drawing.Point(20, 10)
         Me.lblTitle.Name = "lblTitle"
         Me.lblTitle.Size = New System.Drawing.Size(790, 30)
         Me.lblTitle.TabIndex = 0
@@ -66,7 +66,7 @@ Partial Class velrovikPrintResult
         'lblNameTitle
         '
         Me.lblNameTitle.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblNameTitle.Location = New System.Drawing.Point(20, 64)
+        Me.lblNameTitle.Location = New System.Drawing.Point(20, 44)
         Me.lblNameTitle.Name = "lblNameTitle"
         Me.lblNameTitle.Size = New System.Drawing.Size(60, 20)
         Me.lblNameTitle.TabIndex = 1
@@ -75,7 +75,7 @@ Partial Class velrovikPrintResult
         'lblName
         '
         Me.lblName.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblName.Location = New System.Drawing.Point(80, 64)
+        Me.lblName.Location = New System.Drawing.Point(80, 44)
         Me.lblName.Name = "lblName"
         Me.lblName.Size = New System.Drawing.Size(380, 20)
         Me.lblName.TabIndex = 2
@@ -83,7 +83,7 @@ Partial Class velrovikPrintResult
         'lblExam
         '
         Me.lblExam.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblExam.Location = New System.Drawing.Point(20, 96)
+        Me.lblExam.Location = New System.Drawing.Point(20, 70)
         Me.lblExam.Name = "lblExam"
         Me.lblExam.Size = New System.Drawing.Size(440, 20)
         Me.lblExam.TabIndex = 3
@@ -91,7 +91,7 @@ Partial Class velrovikPrintResult
         'lblStartDate
         '
         Me.lblStartDate.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblStartDate.Location = New System.Drawing.Point(20, 122)
+        Me.lblStartDate.Location = New System.Drawing.Point(20, 96)
         Me.lblStartDate.Name = "lblStartDate"
         Me.lblStartDate.Size = New System.Drawing.Size(440, 20)
         Me.lblStartDate.TabIndex = 4
@@ -99,7 +99,7 @@ Partial Class velrovikPrintResult
         'lblExamTime
         '
         Me.lblExamTime.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblExamTime.Location = New System.Drawing.Point(20, 148)
+        Me.lblExamTime.Location = New System.Drawing.Point(20, 122)
         Me.lblExamTime.Name = "lblExamTime"
         Me.lblExamTime.Size = New System.Drawing.Size(440, 20)
         Me.lblExamTime.TabIndex = 5
@@ -107,7 +107,7 @@ Partial Class velrovikPrintResult
         'lblReviewTime
         '
         Me.lblReviewTime.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblReviewTime.Location = New System.Drawing.Point(20, 174)
+        Me.lblReviewTime.Location = New System.Drawing.Point(20, 148)
         Me.lblReviewTime.Name = "lblReviewTime"
         Me.lblReviewTime.Size = New System.Drawing.Size(440, 20)
         Me.lblReviewTime.TabIndex = 6
@@ -115,14 +115,14 @@ Partial Class velrovikPrintResult
         'lblRate
         '
         Me.lblRate.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblRate.Location = New System.Drawing.Point(20, 200)
+        Me.lblRate.Location = New System.Drawing.Point(20, 174)
         Me.lblRate.Name = "lblRate"
         Me.lblRate.Size = New System.Drawing.Size(440, 20)
         Me.lblRate.TabIndex = 7
         '
         'picRadar
         '
-        Me.picRadar.Location = New System.Drawing.Point(480, 60)
+        Me.picRadar.Location = New System.Drawing.Point(480, 44)
         Me.picRadar.Name = "picRadar"
         Me.picRadar.Size = New System.Drawing.Size(330, 163)
         Me.picRadar.TabIndex = 8

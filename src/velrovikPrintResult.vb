@@ -28,18 +28,14 @@ Public Class velrovikPrintResult
             tmr.UseTime = exam.ExamTime
             lblExamTime.Text = "試験時間：" & tmr.GetResultTimeString
         End If
-        If exam.NoUseTimeCount = True Or velrovikExam.IsReview = False Then
-            lblReviewTime.Text = "再挑戦時間：--:--:--"
-        Else
-            tmr.UseTime = exam.ReviewTime
-            lblReviewTime.Text = "再挑戦時間：" & tmr.GetResultTimeString
-        End If
+        ' 再挑戦時間は結果画面の表示どおり（印刷の時には試験画面はもう閉じている）
+        lblReviewTime.Text = "再挑戦時間：" & velrovikResult.lblReviewTime.Text
         lblRate.Text = String.Format("正答率：{0}%", exam.GetAnswerRate())
 
         '分野別の正答率
         Dim listStand As List(Of clsStandard) = exam.GetStandardCountList()
         Dim rateList(listStand.Count - 1) As Integer
-        Dim y As Integer = picRadar.Bottom + 20
+        Dim y As Integer = picRadar.Bottom + 8
 
         For i As Integer = 0 To listStand.Count - 1
             Dim ucStandard As New ucPrintResultStandard
@@ -53,7 +49,7 @@ Public Class velrovikPrintResult
         Dim rad As New clsRadarChart(picRadar)
         rad.WriteChart(rateList)
 
-        _MakeQuest(exam, y + 20)
+        _MakeQuest(exam, y + 8)
     End Sub
 
     ''' <summary>
@@ -85,10 +81,11 @@ Public Class velrovikPrintResult
     End Sub
 
     ''' <summary>
-    ''' 行を (x, y) に置き、y を次の行へ進める。用紙の下に収まらない行は次の列の上から置く
+    ''' 行を (x, y) に置き、y を次の行へ進める。用紙の下に収まらない行は次の列の上から置く。
+    ''' PDF は用紙を 100 下げて描くので、用紙の下の 100 には置かない
     ''' </summary>
     Private Sub _AddRow(row As Control, ByRef x As Integer, ByRef y As Integer, top As Integer)
-        If y + row.Height > pnlPrint.ClientSize.Height - 10 Then
+        If y + row.Height > pnlPrint.ClientSize.Height - 110 Then
             x += _QuestColumnWidth
             y = top
         End If

@@ -150,6 +150,32 @@ Public Class HistoryTests
     End Sub
 
     <Fact>
+    Public Sub FinishedAttemptGetsItsFolderAndItsRetryLandsInALeftoverReviewCopy()
+        ' A retry in an earlier session left its review copy behind (its result screen was closed
+        ' with the title-bar X), so the copy holds only the older exam.
+        clsHistory.WriteDataXml(FinishedExam.Make(1, #1/1/2020#))
+        Dim copyPath As String = Path.Combine(_Folder, "reviewbackup", "examhistory.xml")
+        Directory.CreateDirectory(Path.GetDirectoryName(copyPath))
+        File.Copy(_File, copyPath)
+
+        ' Finishing a newer exam: after the history, the exam window copies each project's
+        ' document into the attempt's folder.
+        Dim exam As clsExam = FinishedExam.Make(2, #1/2/2020 3:04:05 AM#)
+        clsHistory.WriteDataXml(exam)
+        File.Copy(_File, Path.Combine(_Folder, "20200102030405", clsMosBase.ExamReviewFileName(2, 1, "20200102030405")))
+
+        ' Its retry ends; the exam window keeps the copy it finds.
+        exam.QuestList(0).ReviewResult = Results.Right
+        clsHistory.WriteDataReviewXml(exam)
+
+        Dim copy As New XmlDocument()
+        copy.Load(copyPath)
+        Assert.Equal(2, copy.DocumentElement.SelectNodes("exam").Count)
+        Dim retried As XmlNode = copy.DocumentElement.SelectSingleNode("./exam[@startDate='2020/01/02 03:04:05']")
+        Assert.Equal("1", retried.SelectNodes("quest")(0)("reviewResult").InnerText)
+    End Sub
+
+    <Fact>
     Public Sub UnreadableAttemptGivesNothing()
         Dim history As New clsHistory()
         history.ReadListXml()
