@@ -83,10 +83,13 @@ Namespace Microsoft.Office.Interop.Word
             DocumentFile.Save(Xml, _FullName)
         End Sub
 
-        ''' <summary>文書を別のファイルに書き出し、以後はそのファイルの文書とする。拡張子がなければ ".docx" を付ける</summary>
+        ''' <summary>
+        ''' 文書を別のファイルに書き出し、以後はそのファイルの文書とする。拡張子がなければ文書の今の形式
+        ''' （開いた、または最後に保存したファイルの拡張子）を付ける
+        ''' </summary>
         Public Sub SaveAs2(Optional FileName As Object = Nothing)
             Dim path As String = IO.Path.GetFullPath(CStr(FileName))
-            If IO.Path.GetExtension(path) = "" Then path &= ".docx"
+            If IO.Path.GetExtension(path) = "" Then path &= IO.Path.GetExtension(_FullName)
             DocumentFile.Save(Xml, path)
             _FullName = path
         End Sub
