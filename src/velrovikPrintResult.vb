@@ -9,7 +9,6 @@ Public Class velrovikPrintResult
 
     Private Sub velrovikPrintResult_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim exam As clsExam = velrovikStartMenu.Exam
-        Dim tmr As New clsExamTimer(True)
 
         Me.Text = clsMos.AppConstName
         lblTitle.Text = clsMos.PrintTitleName & " 模擬試験 結果"
@@ -21,14 +20,8 @@ Public Class velrovikPrintResult
         End If
         lblStartDate.Text = "実施日：" & exam.StartDate.ToString("yyyy.MM.dd")
 
-        ' 時間は結果画面と同じ条件で表示する
-        If exam.NoUseTimeCount Then
-            lblExamTime.Text = "試験時間：--:--:--"
-        Else
-            tmr.UseTime = exam.ExamTime
-            lblExamTime.Text = "試験時間：" & tmr.GetResultTimeString
-        End If
-        ' 再挑戦時間は結果画面の表示どおり（印刷の時には試験画面はもう閉じている）
+        ' 時間は結果画面の表示どおり（印刷の時には試験画面はもう閉じている）
+        lblExamTime.Text = "試験時間：" & velrovikResult.lblExamTime.Text
         lblReviewTime.Text = "再挑戦時間：" & velrovikResult.lblReviewTime.Text
         lblRate.Text = String.Format("正答率：{0}%", exam.GetAnswerRate())
 
