@@ -44,23 +44,7 @@ Public Class ucResultExam
         End If
 
         '正答率のグラフ描画
-        Dim bar As New clsBarGraph(Me.picRate)
-        bar.BackgroundColor = Color.FromArgb(255, 222, 171)
-        bar.GridColor = Color.FromArgb(248, 156, 11)
-        bar.BarTexture = clsCommon.GetImageFromFile("bg_graph_large.png")
-        bar.SetNumberImageList(New Image() {
-                                          clsCommon.GetImageFromFile("img_num0.png"),
-                                          clsCommon.GetImageFromFile("img_num1.png"),
-                                          clsCommon.GetImageFromFile("img_num2.png"),
-                                          clsCommon.GetImageFromFile("img_num3.png"),
-                                          clsCommon.GetImageFromFile("img_num4.png"),
-                                          clsCommon.GetImageFromFile("img_num5.png"),
-                                          clsCommon.GetImageFromFile("img_num6.png"),
-                                          clsCommon.GetImageFromFile("img_num7.png"),
-                                          clsCommon.GetImageFromFile("img_num8.png"),
-                                          clsCommon.GetImageFromFile("img_num9.png")
-        }, clsCommon.GetImageFromFile("img_nump.png"))
-        bar.WriteGraph(data.Rate)
+        ucResultStandard.WriteRateGraph(Me.picRate, data.Rate)
 
     End Sub
 

@@ -34,7 +34,15 @@ Public Class ucResultStandard
 										StrConv(String.Format("{0,2}", standard.RightCount), VbStrConv.Wide))
 
 		'グラフ描画
-		Dim bar As New clsBarGraph(Me.picRate)
+		' Counts are padded to two places before conversion to full width, so 5 and 25 line up.
+		WriteRateGraph(Me.picRate, rightRate)
+	End Sub
+
+	''' <summary>
+	''' 正答率のグラフを描く（履歴一覧の行 ucResultExam も使う）
+	''' </summary>
+	Friend Shared Sub WriteRateGraph(picRate As PictureBox, rate As Integer)
+		Dim bar As New clsBarGraph(picRate)
 		bar.BackgroundColor = Color.FromArgb(255, 222, 171)
 		bar.GridColor = Color.FromArgb(248, 156, 11)
 		bar.BarTexture = clsCommon.GetImageFromFile("bg_graph_large.png")
@@ -50,7 +58,6 @@ Public Class ucResultStandard
 										  clsCommon.GetImageFromFile("img_num8.png"),
 										  clsCommon.GetImageFromFile("img_num9.png")
 		}, clsCommon.GetImageFromFile("img_nump.png"))
-		' Counts are padded to two places before conversion to full width, so 5 and 25 line up.
-		bar.WriteGraph(rightRate)
+		bar.WriteGraph(rate)
 	End Sub
 End Class
