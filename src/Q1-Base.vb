@@ -32,7 +32,13 @@ Public Class Q1_30
                 _App.CloseFile()
                 _App.OpenFile(strFileName)
             Else
-                ' Neither a .docx nor a backup exists, so the .doc file is opened.
+                ' Neither a .docx nor a .docx backup exists, so the .doc file is opened, restored
+                ' from its backup when the study folder no longer holds it.
+                If Not IO.File.Exists(strOldFileName) AndAlso IO.File.Exists(strHistoryOldFile) Then
+                    IO.File.Copy(strHistoryOldFile, strOldFileName, True)
+                    IO.File.Delete(strHistoryOldFile)
+                    _App.CloseFile()
+                End If
                 _App.OpenFile(strOldFileName)
             End If
         Else
@@ -49,6 +55,11 @@ Public Class Q1_30
                 _App.CloseFile()
                 _App.OpenFile(strFileName)
             Else
+                If Not IO.File.Exists(strOldFileName) AndAlso IO.File.Exists(strHistoryOldFile) Then
+                    IO.File.Copy(strHistoryOldFile, strOldFileName, True)
+                    IO.File.Delete(strHistoryOldFile)
+                    _App.CloseFile()
+                End If
                 _App.OpenFile(strOldFileName)
             End If
         End If
