@@ -57,14 +57,12 @@ Public Class Q1_05
                 '　　⇒10月～3月を一括支払い
                 '◆半年分
                 '　　⇒4か月目に請求           
-                Dim revisionsCount As Integer = .Revisions.Count
-                ' Check 1 only runs when the document holds no revisions at all. The heading
-                ' paragraph must then match exactly, including its trailing vbCr, and carry no
-                ' revisions. If no paragraph has the prefix, nothing is added.
+                ' Check 1: the heading paragraph must match exactly, including its trailing
+                ' vbCr, and carry no revisions. If no paragraph has the prefix, nothing is added.
                 Dim paraCont As Integer = .Paragraphs.Count
                 For index As Integer = 1 To paraCont
                     Dim paraText As String = .Paragraphs(index).Range.Text
-                    If revisionsCount = 0 And paraText.StartsWith("*****お届け期間：") Then
+                    If paraText.StartsWith("*****お届け期間：") Then
                         r.AddResult(paraText = "*****お届け期間：2020年10月～2021年3月*****" & vbCr)
                         r.AddResult(.Paragraphs(index).Range.Revisions.Count = 0)
                     End If
