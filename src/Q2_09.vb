@@ -62,10 +62,10 @@ Public Class Q2_09
                         xn_numId = xn2.Attributes("w:val").Value
                     End If
                     Dim xn_hangingChars As String = ""
-                    ' w:hangingChars is read from the node following numPr. If it lacks that
-                    ' attribute, .Value throws into the catch.
+                    ' w:hangingChars is read from the node following numPr. If that node or
+                    ' attribute is missing, the value stays empty.
                     Dim wp As XmlNode = xn_ws.NextSibling
-                    If Not IsNothing(xn2) Then
+                    If Not IsNothing(wp) AndAlso Not IsNothing(wp.Attributes) AndAlso Not IsNothing(wp.Attributes("w:hangingChars")) Then
                         xn_hangingChars = wp.Attributes("w:hangingChars").Value
 
                     End If
