@@ -84,14 +84,16 @@ Public Class Q2_12
         ' The save must come before the reset below, or the learner's value would be overwritten
         ' first.
         If Not startMenu.Exam.ExamExit_Click Then
-            ' With the default mark nothing is written, so an older saved file remains and is
-            ' restored next time.
+            ' With the default mark nothing is written, and an older saved file is removed so the
+            ' defaults apply next time.
             If _Word.App.Options.DeletedTextMark <> Word.WdDeletedTextMark.wdDeletedTextMarkStrikeThrough Then
                 Dim fileName As String = "S2P3_ViewOptionsItem1.txt"
                 ' False overwrites any earlier file.
                 Dim chku As StreamWriter = New StreamWriter(Path.Combine(backupDir, fileName), False, System.Text.Encoding.GetEncoding("shift_jis"))
                 chku.Write(CStr(_Word.App.Options.DeletedTextMark))
                 chku.Close()
+            ElseIf File.Exists(Path.Combine(backupDir, "S2P3_ViewOptionsItem1.txt")) Then
+                File.Delete(Path.Combine(backupDir, "S2P3_ViewOptionsItem1.txt"))
             End If
         End If
 
