@@ -31,8 +31,8 @@ Public Class Q2_18
 
         Dim saveFile As String = IO.Path.Combine(saveFolder, "海.jpg")
         Dim copyFile As String = IO.Path.Combine(resourceFolder, "海.jpg")
-        ' File.Copy does not overwrite, so a picture left from an earlier run makes this throw.
-        IO.File.Copy(copyFile, saveFile)
+        ' File.Copy overwrites, so a picture left from an earlier run is replaced.
+        IO.File.Copy(copyFile, saveFile, True)
 
 
     End Sub
