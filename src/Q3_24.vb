@@ -91,7 +91,7 @@ Public Class Q3_24
                 .DeletedTextMark = Microsoft.Office.Interop.Word.WdDeletedTextMark.wdDeletedTextMarkStrikeThrough
                 .DeletedTextColor = Microsoft.Office.Interop.Word.WdColorIndex.wdByAuthor
                 '全フォーマット
-                .RevisedPropertiesMark = Microsoft.Office.Interop.Word.WdRevisedPropertiesMark.wdRevisedPropertiesMarkNone
+                If Not File.Exists(path1) Then .RevisedPropertiesMark = Microsoft.Office.Interop.Word.WdRevisedPropertiesMark.wdRevisedPropertiesMarkNone
                 '全フォーマット - 次の色
                 .RevisedPropertiesColor = Microsoft.Office.Interop.Word.WdColorIndex.wdByAuthor
 
@@ -132,12 +132,16 @@ Public Class Q3_24
                     ' CStr writes the enum's numeric value, which BeforeProject converts back.
                     writer.Write(CStr(.RevisedPropertiesMark))
                     writer.Close()
+                ElseIf File.Exists(Path.Combine(backupFolderPath, "S3P6_ViewOptionsItem1.txt")) Then
+                    File.Delete(Path.Combine(backupFolderPath, "S3P6_ViewOptionsItem1.txt"))
                 End If
                 If .RevisedPropertiesColor <> Microsoft.Office.Interop.Word.WdColorIndex.wdByAuthor Then
                     Dim ItemSTR As String = "S3P6_ViewOptionsItem2.txt"
                     Dim writer As New System.IO.StreamWriter((Path.Combine(backupFolderPath, ItemSTR)), False, System.Text.Encoding.GetEncoding("shift_jis"))
                     writer.Write(CStr(.RevisedPropertiesColor))
                     writer.Close()
+                ElseIf File.Exists(Path.Combine(backupFolderPath, "S3P6_ViewOptionsItem2.txt")) Then
+                    File.Delete(Path.Combine(backupFolderPath, "S3P6_ViewOptionsItem2.txt"))
                 End If
             End With
         End If

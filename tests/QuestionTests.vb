@@ -70,6 +70,32 @@ Public Class QuestionTests
     End Sub
 
     <Fact>
+    Public Sub RevisionMarkChosenInAProjectIsBackWhenItStartsAgain()
+        ' The exam the start menu holds while the exam bar runs.
+        Dim forms As Object = GetType(clsMos).Assembly.GetType("MOS2019.My.MyProject").GetProperty("Forms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        CType(forms.GetType().GetProperty("velrovikStartMenu").GetValue(forms), velrovikStartMenu).Exam = New clsExam()
+        Directory.CreateDirectory(Path.Combine(clsMosBase.GetHistoyFolderPath(), "backup"))
+        Dim filePath As String = WriteDocument("mogi3-project6.docx", "<p>ホリスガーデン緑ヶ丘販売開始</p>")
+        Dim word As clsWordWindow = OpenWord(filePath)
+        Try
+            Dim quest As clsExamQuest = Grade(word, 3, 24, isTask:=False)
+            word.App.Options.RevisedPropertiesMark = Microsoft.Office.Interop.Word.WdRevisedPropertiesMark.wdRevisedPropertiesMarkColorOnly
+            quest.OfficeResult.AfterProject(False)
+            quest.OfficeResult.BeforeProject(False)
+            Assert.Equal(Microsoft.Office.Interop.Word.WdRevisedPropertiesMark.wdRevisedPropertiesMarkColorOnly, word.App.Options.RevisedPropertiesMark)
+            ' Set back to no mark, it stays so the next time.
+            word.App.Options.RevisedPropertiesMark = Microsoft.Office.Interop.Word.WdRevisedPropertiesMark.wdRevisedPropertiesMarkNone
+            quest.OfficeResult.AfterProject(False)
+            quest.OfficeResult.BeforeProject(False)
+            Assert.Equal(Microsoft.Office.Interop.Word.WdRevisedPropertiesMark.wdRevisedPropertiesMarkNone, word.App.Options.RevisedPropertiesMark)
+            quest.OfficeResult.AfterProject(False)
+        Finally
+            word.CloseOffice(False)
+            File.Delete(filePath)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CompStrIsInnerStrAndBeginWithLeaveOutWordsMarks()
         ' Paragraph, end-of-cell/row and footnote reference marks are not compared; tabs and spaces are.
         Assert.True(clsOfficeQuest.CompStr("休館日" & vbTab & "月曜日", "休館日" & vbTab & "月曜日" & Chr(2) & vbCr))
