@@ -106,7 +106,7 @@ Public Class Q3_28
                 .InsertedTextColor = WdColorIndex.wdByAuthor
                 .DeletedTextMark = WdDeletedTextMark.wdDeletedTextMarkStrikeThrough
                 .DeletedTextColor = WdColorIndex.wdByAuthor
-                .RevisedPropertiesMark = WdRevisedPropertiesMark.wdRevisedPropertiesMarkNone
+                If IO.File.Exists(ViewOptionsItem1Filename) = False Then .RevisedPropertiesMark = WdRevisedPropertiesMark.wdRevisedPropertiesMarkNone
                 .RevisedPropertiesColor = WdColorIndex.wdByAuthor
             End With
 
@@ -126,8 +126,8 @@ Public Class Q3_28
         Dim backupFolder As String = System.IO.Path.Combine(GetHistoyFolderPath(), "backup")
 
         ' Files are written only outside exam exit, and only when a value differs from its
-        ' default. A default value writes nothing, so an older file stays and is restored on
-        ' the next run.
+        ' default. A default value deletes any older file, so it is not restored on the next
+        ' run.
         If velrovikStartMenu.Exam.ExamExit_Click = False Then
             If _Word.App.Options.RevisedPropertiesMark <> WdRevisedPropertiesMark.wdRevisedPropertiesMarkNone Then
                 Dim ViewOptionsItem1Filename As String = "S3P6_ViewOptionsItem1.txt"
@@ -135,6 +135,8 @@ Public Class Q3_28
                 Dim objWriter1 As New System.IO.StreamWriter(System.IO.Path.Combine(backupFolder, ViewOptionsItem1Filename), False, System.Text.Encoding.GetEncoding("shift_jis"))
                 objWriter1.Write(CStr(_Word.App.Options.RevisedPropertiesMark))
                 objWriter1.Close()
+            ElseIf IO.File.Exists(IO.Path.Combine(backupFolder, "S3P6_ViewOptionsItem1.txt")) Then
+                IO.File.Delete(IO.Path.Combine(backupFolder, "S3P6_ViewOptionsItem1.txt"))
             End If
 
             If _Word.App.Options.RevisedPropertiesColor <> WdColorIndex.wdByAuthor Then
@@ -142,6 +144,8 @@ Public Class Q3_28
                 Dim objWriter2 As New System.IO.StreamWriter(System.IO.Path.Combine(backupFolder, ViewOptionsItem2Filename), False, System.Text.Encoding.GetEncoding("shift_jis"))
                 objWriter2.Write(CStr(_Word.App.Options.RevisedPropertiesColor))
                 objWriter2.Close()
+            ElseIf IO.File.Exists(IO.Path.Combine(backupFolder, "S3P6_ViewOptionsItem2.txt")) Then
+                IO.File.Delete(IO.Path.Combine(backupFolder, "S3P6_ViewOptionsItem2.txt"))
             End If
         End If
 
