@@ -44,10 +44,10 @@ Public Class Q4_01
         Dim tagetPath As String = System.IO.Path.Combine(tarcurFolder, "花火大会.pdf")
         Dim backupPath As String = System.IO.Path.Combine(backFolder, "花火大会.pdf")
 
-        ' Puts the PDF kept by AfterProject back into the study folder. File.Copy does not
-        ' overwrite, so this throws if the file is already there.
+        ' Puts the PDF kept by AfterProject back into the study folder. A file already
+        ' there is overwritten.
         If System.IO.File.Exists(backupPath) Then
-            System.IO.File.Copy(backupPath, tagetPath)
+            System.IO.File.Copy(backupPath, tagetPath, True)
         End If
 
     End Sub
