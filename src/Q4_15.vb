@@ -26,12 +26,15 @@ Public Class Q4_15
                 End If
             Next
             If objRes.IsRight Then
+                Dim found As Boolean = False
                 For idx As Integer = 1 To pcount
                     If ps(idx).Range.Text.StartsWith("また、館内工房におきまして、新進のガラス工芸作家") Then
                         objRes.AddResult(clsOfficeQuest.CompStr(ps(idx).Range.Text.Replace("/", ""), "また、館内工房におきまして、新進のガラス工芸作家、宮野里美" & ChrW(&H2005) & "氏によるステンドグラス教室が開催されています。" & vbCr))
+                        found = True
                         Exit For
                     End If
                 Next
+                If Not found Then objRes.AddResult(False)
             Else
                 objRes.AddResult(False)
             End If
