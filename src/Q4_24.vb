@@ -25,8 +25,8 @@ Public Class Q4_24
                     ' 119.05 by 433.7 must match exactly as stored.
                     objRes.AddResult(doc.InlineShapes(sMart).Height = 119.05F)
                     objRes.AddResult(doc.InlineShapes(sMart).Width = 433.7F)
-                    ' The quick style name is read from the first inline shape.
-                    objRes.AddResult(doc.InlineShapes(1).SmartArt.QuickStyle.Name = "シンプル")
+                    ' The quick style name is read from the first SmartArt inline shape.
+                    objRes.AddResult(doc.InlineShapes(sMart).SmartArt.QuickStyle.Name = "シンプル")
                     Dim pEnd As Integer = 0
                     Dim pEndIdx As Integer = 0
                     ' The lead-in paragraph is located by its full text.
