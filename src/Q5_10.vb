@@ -35,11 +35,11 @@ Public Class Q5_10
 					If ShapeIndex <= 0 Then GoTo lbl_exit
 
 					'SmartArtの分類
-					res.AddResult(.InlineShapes(2).SmartArt.Layout.Category = "process")
+					res.AddResult(.InlineShapes(ShapeIndex).SmartArt.Layout.Category = "process")
 					'SmartArtのレイアウト
-					res.AddResult(.InlineShapes(2).SmartArt.Layout.Name = "分割ステップ")
+					res.AddResult(.InlineShapes(ShapeIndex).SmartArt.Layout.Name = "分割ステップ")
 					'色
-					res.AddResult(.InlineShapes(2).SmartArt.Color.Name = "カラフル - アクセント 2 から 3")
+					res.AddResult(.InlineShapes(ShapeIndex).SmartArt.Color.Name = "カラフル - アクセント 2 から 3")
 				End If
 
 			End With
