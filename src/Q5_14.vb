@@ -27,7 +27,7 @@ Public Class Q5_14
 					Else
 						Continue For
 					End If
-					res.AddResult(.Paragraphs(i).LineSpacing = 15) '１．５行
+					res.AddResult(.Paragraphs(i).LineSpacing = 18) '１．５行
 
 				Next
 			End With

@@ -6,13 +6,13 @@ Imports MOS2019
 Public Class QuestionTests
 
     Private Const LineSpacingParagraphs As String =
-        "<p LineSpacing=""15"">当社が自信をもってお届けする物件です。</p>" &
-        "<p LineSpacing=""15"">横浜市には、山下公園、赤レンガ倉庫、中華街があります。</p>" &
+        "<p LineSpacingRule=""1"" LineSpacing=""18"">当社が自信をもってお届けする物件です。</p>" &
+        "<p LineSpacingRule=""1"" LineSpacing=""18"">横浜市には、山下公園、赤レンガ倉庫、中華街があります。</p>" &
         "<p>お問い合わせ先</p>"
 
     <Fact>
     Public Sub ParagraphFormattingIsGraded()
-        Dim rightBody As String = LineSpacingParagraphs & "<p LineSpacing=""15"">気になる物件がございましたら、まずはご連絡ください。</p>"
+        Dim rightBody As String = LineSpacingParagraphs & "<p LineSpacingRule=""1"" LineSpacing=""18"">気になる物件がございましたら、まずはご連絡ください。</p>"
         Assert.Equal(clsResult.ResultTypes.Right, GradeDocument(5, 14, rightBody))
         Dim wrongBody As String = LineSpacingParagraphs & "<p>気になる物件がございましたら、まずはご連絡ください。</p>"
         Assert.Equal(clsResult.ResultTypes.Miss, GradeDocument(5, 14, wrongBody))
