@@ -29,7 +29,7 @@ Public Class Q5_15
 				For Each tbl As Table In .Tables
 					' Checked on every table, so a single table whose first row differs fails the
 					' whole exercise.
-					res.AddResult(tbl.Rows.Item(1).HeadingFormat = 0)  'すべての表の1行目 をテキスト列として繰り返し指定する
+					res.AddResult(tbl.Rows.Item(1).HeadingFormat <> 0)  'すべての表の1行目 をテキスト列として繰り返し指定する
 				Next
 			End With
 

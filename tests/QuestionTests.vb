@@ -28,6 +28,10 @@ Public Class QuestionTests
         Assert.Equal(clsResult.ResultTypes.Right, GradeDocument(1, 15, "<p>受講料一覧</p>" & String.Format(rows, "70.85")))
         ' The column was widened to fit its contents.
         Assert.Equal(clsResult.ResultTypes.Miss, GradeDocument(1, 15, "<p>受講料一覧</p>" & String.Format(rows, "90")))
+        ' The first row of every table repeats as the title row on each page.
+        Dim titleRow As String = "<table><tr{0}><tc>おすすめ物件①</tc></tr><tr><tc>所在地</tc></tr></table><p/>"
+        Assert.Equal(clsResult.ResultTypes.Right, GradeDocument(5, 15, String.Format(titleRow, " HeadingFormat=""-1""")))
+        Assert.Equal(clsResult.ResultTypes.Miss, GradeDocument(5, 15, String.Format(titleRow, "")))
     End Sub
 
     <Fact>
