@@ -71,7 +71,7 @@ Public Class Q5_25
         Else
             App.ActiveWindow.View.RevisionsFilter.Markup = Word.WdRevisionsMarkup.wdRevisionsMarkupSimple '　変更履歴を解除
             Dim Opts As Word.Options = App.Options
-            Opts.InsertedTextMark = Word.WdInsertedTextMark.wdInsertedTextMarkBold
+            If Not System.IO.File.Exists(sMOS_vbaItem1Path) Then Opts.InsertedTextMark = Word.WdInsertedTextMark.wdInsertedTextMarkBold
             Opts.InsertedTextColor = Word.WdColorIndex.wdByAuthor
             Opts.DeletedTextMark = 1
             Opts.DeletedTextColor = Word.WdColorIndex.wdByAuthor
@@ -99,6 +99,9 @@ Public Class Q5_25
                 Dim sw1 As New System.IO.StreamWriter(IO.Path.Combine(cdBackup, sMOS_vbaItem1), False,System.Text.Encoding.GetEncoding("shift_jis"))
                 sw1.Write(CStr(CType(App.Options.InsertedTextMark, Integer)))
                 sw1.Close()
+            Else
+                Dim sMOS_vbaItem1Old As String = IO.Path.Combine(cdBackup, "S5P7_ViewOptionsItem1.txt")
+                If System.IO.File.Exists(sMOS_vbaItem1Old) Then System.IO.File.Delete(sMOS_vbaItem1Old)
             End If
 
             If App.Options.InsertedTextColor <> Word.WdColorIndex.wdByAuthor Then
@@ -106,6 +109,9 @@ Public Class Q5_25
                 Dim sw2 As New System.IO.StreamWriter(IO.Path.Combine(cdBackup, sMOS_vbaItem2), False,System.Text.Encoding.GetEncoding("shift_jis"))
                 sw2.Write(CStr(CType(App.Options.InsertedTextColor, Integer)))
                 sw2.Close()
+            Else
+                Dim sMOS_vbaItem2Old As String = IO.Path.Combine(cdBackup, "S5P7_ViewOptionsItem2.txt")
+                If System.IO.File.Exists(sMOS_vbaItem2Old) Then System.IO.File.Delete(sMOS_vbaItem2Old)
             End If
         End If
 
