@@ -80,7 +80,9 @@ Public Class Q5_30
             Else
                 .ActiveWindow.View.RevisionsFilter.Markup = Word.WdRevisionsMarkup.wdRevisionsMarkupSimple
                 With .Options
-                    .InsertedTextMark = Word.WdInsertedTextMark.wdInsertedTextMarkItalic
+                    If File.Exists(strInsertedTextMark1) = False Then
+                        .InsertedTextMark = Word.WdInsertedTextMark.wdInsertedTextMarkItalic
+                    End If
                     .InsertedTextColor = Word.WdColorIndex.wdByAuthor
                     .DeletedTextMark = Word.WdDeletedTextMark.wdDeletedTextMarkStrikeThrough
                     .DeletedTextColor = Word.WdColorIndex.wdByAuthor
@@ -115,6 +117,8 @@ Public Class Q5_30
                     Dim sw As New StreamWriter(Path.Combine(backupPath, strInsertedTextMark1), False, System.Text.Encoding.GetEncoding("shift_jis"))
                     sw.Write(CStr(_Word.App.Options.InsertedTextMark))
                     sw.Close()
+                ElseIf File.Exists(Path.Combine(backupPath, "S5P7_ViewOptionsItem1.txt")) Then
+                    File.Delete(Path.Combine(backupPath, "S5P7_ViewOptionsItem1.txt"))
                 End If
                 ' -1 is wdByAuthor, the default colour set below.
                 If Not (_Word.App.Options.InsertedTextColor = -1) Then
@@ -122,6 +126,8 @@ Public Class Q5_30
                     Dim sw As New StreamWriter(Path.Combine(backupPath, strInsertedTextColor2), False, System.Text.Encoding.GetEncoding("shift_jis"))
                     sw.Write(CStr(_Word.App.Options.InsertedTextColor))
                     sw.Close()
+                ElseIf File.Exists(Path.Combine(backupPath, "S5P7_ViewOptionsItem2.txt")) Then
+                    File.Delete(Path.Combine(backupPath, "S5P7_ViewOptionsItem2.txt"))
                 End If
             End If
 
