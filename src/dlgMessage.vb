@@ -39,6 +39,9 @@ Public Class dlgMessage
         ' A single button with caller-supplied text always returns OK.
         Dim btns(0) As System.Windows.Forms.Button
         btns(0) = _GetNewButton(buttonText, DialogResult.OK)
+        Do While pnlFooter.Controls.Count > 0
+            pnlFooter.Controls(0).Dispose()
+        Loop
         pnlFooter.Controls.Clear()
         pnlFooter.Controls.AddRange(btns)
         Return _ShowDialog(text, icon)
@@ -88,6 +91,9 @@ Public Class dlgMessage
         End Select
         ' Buttons left from an earlier call are removed so the centring counts only the current
         ' set.
+        Do While pnlFooter.Controls.Count > 0
+            pnlFooter.Controls(0).Dispose()
+        Loop
         pnlFooter.Controls.Clear()
         pnlFooter.Controls.AddRange(btns)
         Return _ShowDialog(text, icon)
@@ -101,6 +107,7 @@ Public Class dlgMessage
         logger.Info("msg:" + text.Replace(vbCrLf, " "))
         ' Setting the text raises TextChanged, which rebuilds the WPF text shown in ElementHost1.
         lblMessage.Text = text
+        Dim oldImage As System.Drawing.Image = picIcon.Image
         Select Case icon
             Case MessageBoxIcon.Information  ''Asterisk
                 picIcon.Image = SystemIcons.Asterisk.ToBitmap()
@@ -113,6 +120,7 @@ Public Class dlgMessage
             Case Else
                 picIcon.Image = Nothing
         End Select
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         ' The buttons were replaced without a size change, so the centring handler is called
         ' directly; it does not use its event argument.
         pnlFooter_SizeChanged(pnlFooter, Nothing)
