@@ -89,7 +89,8 @@ Public Class ucAnswer
         If CanNext Then
             ' While timPlay is waiting after narration, the pending tick advances the step if
             ' auto-play is on, so this only returns True.
-            If Not timPlay.Enabled Then
+            If Not timPlay.Enabled Or Not _IsAutoPlay Then
+                timPlay.Enabled = False
                 _AnswerStep += 1
                 Call _Play()
             End If
@@ -121,7 +122,9 @@ Public Class ucAnswer
                 If _AnswerStepQuantity > _AnswerStep Then
                     Dim imgFilePath As String = _GetImageFilePath()
                     If System.IO.File.Exists(imgFilePath) Then
+                        Dim oldImg As Image = picAnswer.Image
                         picAnswer.Image = Image.FromFile(imgFilePath)
+                        If oldImg IsNot Nothing Then oldImg.Dispose()
                         ' At 120 DPI (ratio 1.25) the picture is redrawn onto a bitmap the size of
                         ' the control, trimmed 13 pixels at the bottom.
                         If ratio = 1.25 Then
@@ -134,7 +137,9 @@ Public Class ucAnswer
 
                             cached.Dispose()
                             cnvSurface.Dispose()
+                            Dim loadedImg As Image = picAnswer.Image
                             picAnswer.Image = tmpImg
+                            loadedImg.Dispose()
                         End If
 
                         If _IsSound Then
