@@ -215,10 +215,9 @@ Public Class ucPictureCheckboxPanel
     '-------------------------------------------------------------------------------
     Private Sub pnlButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlButton.MouseLeave
 
-        ' The normal picture is restored only when both hover images are loaded. With only one
-        ' loaded, the hover picture stays after the pointer leaves.
+        ' The normal picture is restored when at least one hover image is loaded.
         If Not Enabled Then
-        ElseIf IsNothing(_imgHoverOn) Or IsNothing(_imgHoverOff) Then
+        ElseIf IsNothing(_imgHoverOn) AndAlso IsNothing(_imgHoverOff) Then
         Else
             Call _RefreshImg() 'マウスカーソル移動（マウスが入った場合）処理を無効に
         End If
