@@ -493,6 +493,7 @@ Partial Public Class velrovikExam
             dlg.Button1.ImageAlign = ContentAlignment.MiddleCenter
             dlg.TopMost = True
             dlg.ShowDialog()
+            dlg.Dispose()
             _setForegroundOfficeWindow()
         End If
         _StartMenu.Exam.PbpSaiten_Click = False
