@@ -75,32 +75,36 @@ Partial Public Class velrovikExam
                 End If
             Next
             'ファイル複製
-            sourceFiles = IO.Directory.GetFiles(sourceFontFolderPath, "*", IO.SearchOption.TopDirectoryOnly)
-            For Each sourceFile In sourceFiles
-                fileName = sourceFile.Replace(sourceFontFolderPath & "\", "")
-                If fileName.ToUpper = "明瞭活字書体.XML" Then
-                    buf = IO.Path.Combine(toFontFolderPath, fileName)
-                    If IO.Directory.Exists(buf) = False Then
-                        IO.File.Delete(buf)
+            If IO.Directory.Exists(sourceFontFolderPath) = True Then
+                sourceFiles = IO.Directory.GetFiles(sourceFontFolderPath, "*", IO.SearchOption.TopDirectoryOnly)
+                For Each sourceFile In sourceFiles
+                    fileName = sourceFile.Replace(sourceFontFolderPath & "\", "")
+                    If fileName.ToUpper = "明瞭活字書体.XML" Then
+                        buf = IO.Path.Combine(toFontFolderPath, fileName)
+                        If IO.Directory.Exists(buf) = False Then
+                            IO.File.Delete(buf)
+                        End If
+                        IO.File.Copy(sourceFile, IO.Path.Combine(toFontFolderPath, fileName))
+                        IO.File.Delete(sourceFile)
                     End If
-                    IO.File.Copy(sourceFile, IO.Path.Combine(toFontFolderPath, fileName))
-                    IO.File.Delete(sourceFile)
-                End If
-            Next
+                Next
+            End If
 
             'ファイル複製
-            sourceFiles = IO.Directory.GetFiles(sourceColorFolderPath, "*", IO.SearchOption.TopDirectoryOnly)
-            For Each sourceFile In sourceFiles
-                fileName = sourceFile.Replace(sourceColorFolderPath & "\", "")
-                If fileName.ToUpper = "紅葉.XML" Then
-                    buf = IO.Path.Combine(toColorFolderPath, fileName)
-                    If IO.Directory.Exists(buf) = False Then
-                        IO.File.Delete(buf)
+            If IO.Directory.Exists(sourceColorFolderPath) = True Then
+                sourceFiles = IO.Directory.GetFiles(sourceColorFolderPath, "*", IO.SearchOption.TopDirectoryOnly)
+                For Each sourceFile In sourceFiles
+                    fileName = sourceFile.Replace(sourceColorFolderPath & "\", "")
+                    If fileName.ToUpper = "紅葉.XML" Then
+                        buf = IO.Path.Combine(toColorFolderPath, fileName)
+                        If IO.Directory.Exists(buf) = False Then
+                            IO.File.Delete(buf)
+                        End If
+                        IO.File.Copy(sourceFile, IO.Path.Combine(toColorFolderPath, fileName))
+                        IO.File.Delete(sourceFile)
                     End If
-                    IO.File.Copy(sourceFile, IO.Path.Combine(toColorFolderPath, fileName))
-                    IO.File.Delete(sourceFile)
-                End If
-            Next
+                Next
+            End If
         End If
         If IO.Directory.Exists(sourceChartsFolderPath) = True Then
             'ファイル複製
@@ -188,10 +192,9 @@ Partial Public Class velrovikExam
             Dim fileName As String
             For Each thmxFile In thmxFiles
                 fileName = thmxFile.Replace(sourceFilePath & "\", "")
-                ' File.Copy does not overwrite. A file of the same name already in the target
-                ' throws, which ends the loop, leaves the remaining files in the backup folder and
-                ' returns False.
-                IO.File.Copy(thmxFile, IO.Path.Combine(toFilePath, fileName))
+                ' A file of the same name already in the target is overwritten by the user's
+                ' original.
+                IO.File.Copy(thmxFile, IO.Path.Combine(toFilePath, fileName), True)
                 IO.File.Delete(thmxFile)
             Next
         Catch ex As Exception
@@ -342,10 +345,10 @@ Partial Public Class velrovikExam
                         End If
                     End If
                 Next
-                txblock.FontSize = getSize(lbConfig.SizeLv)
-                txblock.Tag = lbConfig
 
             End If
+            txblock.FontSize = getSize(lbConfig.SizeLv)
+            txblock.Tag = lbConfig
             labelBase.Child = createText(txblock)
 
             Return True
@@ -372,7 +375,7 @@ Partial Public Class velrovikExam
                     ulps.Add(ulp)
                     ' This jumps to the last character of "{UE}"; the loop's own increment then
                     ' moves one more place.
-                    i = i + ep + 4 '{US}でサイズがあるからつじつま合わせ
+                    i = i + ep + 3 '{US}でサイズがあるからつじつま合わせ
                 End If
             End If
         Next
@@ -459,7 +462,8 @@ Partial Public Class velrovikExam
                             ' is compared with the underlined span, inclusive at both ends. A
                             ' click on or right next to a dotted word copies that word, and only
                             ' the first match is used.
-                            If ulp.StPos <= tr.Text.Length And tr.Text.Length <= item Then
+                            Dim clickLen As Integer = tr.Text.Replace(vbCrLf, vbTab).Length
+                            If ulp.StPos <= clickLen And clickLen <= item Then
                                 System.Windows.Forms.Clipboard.SetText(ulp.CopyWord)
                                 Return
                             End If
