@@ -446,7 +446,7 @@ Partial Public Class velrovikExam
             AnimeBorder.Location = New System.Drawing.Point(HusenMarginHusen - 1, CInt(dpiSize * 73) - 1)
 
         End If
-        upt1.init("１", "btn_result_quest_case_right.png", "btn_result_quest_case_right.png", False, False)
+        upt1.init("１", "btn_result_quest_case_right.png", "btn_result_quest_case_miss.png", False, False)
         upt2.init("２", "btn_result_quest_case_right.png", "btn_result_quest_case_miss.png", False, False)
         upt3.init("３", "btn_result_quest_case_right.png", "btn_result_quest_case_miss.png", False, False)
         upt4.init("４", "btn_result_quest_case_right.png", "btn_result_quest_case_miss.png", False, False)
