@@ -639,10 +639,12 @@ Partial Public Class velrovikExam
 
 
             ' No ends the exam here and leaves the sub. Yes falls through and resumes timing.
-            If dialog.ShowDialog("試験時間が終了しました。" + vbCrLf + _
+            Dim answer As Windows.Forms.DialogResult = dialog.ShowDialog("試験時間が終了しました。" + vbCrLf + _
                                  "試験を続けた場合、これ以降に解答したプロジェクトの採点結果は正答率に反映しません。" + vbCrLf + _
                                  "試験を続けますか？", _
-                                 MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.No Then
+                                 MessageBoxButtons.YesNo, MessageBoxIcon.Information)
+            dialog.Dispose()
+            If answer = Windows.Forms.DialogResult.No Then
 
                 ''------------------------------------------------------------------------------
                 ''現在の内容を保存
