@@ -182,11 +182,12 @@ Partial Public Class velrovikExam
             '戻る
 
             logger.Info("F02E04")
+            finishDlg.Dispose()
 
             '終了フラグを落とす
             Me.ReviewClick = False
-            ' The No path has no Exit Sub, so the closing lines after the If, which re-enable
-            ' Office and restart the timer, also run after the screen change.
+            ' The No path ends with Exit Sub, so the closing lines after the If, which re-enable
+            ' Office and restart the timer, do not run after the screen change.
             Me.bReturn = True
 
             Dim smpReviewMode As Boolean
@@ -319,8 +320,10 @@ Partial Public Class velrovikExam
             End If
 
             Me.Cursor = Cursors.Default
+            Exit Sub
         Else
             logger.Info("F02E05")
+            finishDlg.Dispose()
         End If
         '試験を中断しない場合はOfficeを操作可能に
         Me._OfcApp.Enabled = True
@@ -376,6 +379,7 @@ Partial Public Class velrovikExam
         If messageDlg.DialogResult = Windows.Forms.DialogResult.OK Then
             logger.Info("F02E07")
         End If
+        messageDlg.Dispose()
         Me._OfcApp.Enabled = True
 
         Me._setForegroundOfficeWindow()
@@ -438,6 +442,7 @@ Partial Public Class velrovikExam
             ' ボタンを表示、イベントを起動
             Dim result As DialogResult
             result = resetDlg.ShowDialog(resetMessage, System.Windows.Forms.MessageBoxButtons.YesNo, resetDlgIcon)
+            resetDlg.Dispose()
 
             If result = Windows.Forms.DialogResult.Yes Then
                 logger.Info("F02E09")
@@ -642,7 +647,10 @@ Partial Public Class velrovikExam
             'タイマーストップ解除
             Me.ExamTime.Restart()
         Catch ex As Exception
+            logger.Error(ex.ToString)
             Me.Cursor = Cursors.Default
+            Me.ExamTime.Restart()
+            Me._OfcApp.Enabled = True
         End Try
 
     End Sub
