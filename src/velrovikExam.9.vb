@@ -415,15 +415,17 @@ Partial Public Class velrovikExam
                 '時間切れによる未回答を「未回答」にする
                 For j As Integer = 0 To _QuestContainerList.Count - 1
 
-                    ' In the per-task modes every entry is updated, not only the current project.
+                    ' In the per-task modes only the entry of the current task is updated.
                     ' The flag is both set and cleared, so it always reflects the current
                     ' time-over state.
                     Dim container As clsExamQuestContainer = _QuestContainerList(j)
 
-                    If Not ExamTime.IsTimeOver Then
-                        container.ExamQuest.IsNotAnswered = False
-                    Else
-                        container.ExamQuest.IsNotAnswered = True
+                    If _NowQuest.ExamNo = container.ExamQuest.ExamNo AndAlso _NowQuest.ProjectNo = container.ExamQuest.ProjectNo AndAlso _NowQuest.QuestNo = container.ExamQuest.QuestNo Then
+                        If Not ExamTime.IsTimeOver Then
+                            container.ExamQuest.IsNotAnswered = False
+                        Else
+                            container.ExamQuest.IsNotAnswered = True
+                        End If
                     End If
 
                 Next
