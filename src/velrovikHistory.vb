@@ -88,7 +88,9 @@ Public Class velrovikHistory
         _Data = New clsHistory
         _Data.ReadListXml()
 
-        Me.pnlResultList.Controls.Clear()
+        Do While Me.pnlResultList.Controls.Count > 0
+            Me.pnlResultList.Controls(0).Dispose()
+        Loop
 
         dpi = clsCommon.GetDpi
         ' Scale factor for the fonts below. At 120 DPI it is 1.25, so 11.25pt becomes Floor(9.0) =
