@@ -74,11 +74,10 @@ Public Class velrovikPrintResult
     End Sub
 
     ''' <summary>
-    ''' 行を (x, y) に置き、y を次の行へ進める。用紙の下に収まらない行は次の列の上から置く。
-    ''' PDF は用紙を 100 下げて描くので、用紙の下の 100 には置かない
+    ''' 行を (x, y) に置き、y を次の行へ進める。用紙の下に収まらない行は次の列の上から置く
     ''' </summary>
     Private Sub _AddRow(row As Control, ByRef x As Integer, ByRef y As Integer, top As Integer)
-        If y + row.Height > pnlPrint.ClientSize.Height - 110 Then
+        If y + row.Height > pnlPrint.ClientSize.Height - 10 Then
             x += _QuestColumnWidth
             y = top
         End If

@@ -751,7 +751,7 @@ Public Class velrovikResult
                 page.Width = ximg.PixelWidth
                 page.Height = ximg.PixelHeight
                 Dim xgr = PdfSharp.Drawing.XGraphics.FromPdfPage(page)
-                xgr.DrawImage(ximg, 0, 100, ximg.PixelWidth, ximg.PixelHeight)
+                xgr.DrawImage(ximg, 0, 0, ximg.PixelWidth, ximg.PixelHeight)
                 ' and save the new pdf
                 document.Save(sfd.FileName)
 
@@ -877,11 +877,11 @@ Public Class velrovikResult
                     ResultString = "○"
                 End If
 
-                CsvLine6 = CsvLine6 & "," & Quest.Keyword.ToString
+                CsvLine6 = CsvLine6 & "," & CsvField(Quest.Keyword.ToString)
 
                 CsvLine6 = CsvLine6 & "," & ResultString
 
-                CsvLine6 = CsvLine6 & "," & Quest.Title.ToString
+                CsvLine6 = CsvLine6 & "," & CsvField(Quest.Title.ToString)
 
             Next
 
@@ -897,7 +897,7 @@ Public Class velrovikResult
                 RetryTimeStr = "--:--:--"
             End If
 
-            outdata = outdata & inputUserName & ","
+            outdata = outdata & CsvField(inputUserName) & ","
             outdata = outdata & RightRate.ToString & "%,"
             outdata = outdata & clsMos.TextName & ","
             outdata = outdata & clsMos.LevelName & ","
@@ -919,6 +919,13 @@ Public Class velrovikResult
 
     End Sub
 
+
+    Private Function CsvField(value As String) As String
+        If value.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+            Return """" & value.Replace("""", """""") & """"
+        End If
+        Return value
+    End Function
 
     Private Sub pbpStartMenu_Click(sender As Object, e As EventArgs) Handles pbpStartMenu.Click
         logger.Info("スタートメニューボタン押下")
