@@ -26,7 +26,7 @@ Public Class velrovikSizeConfig
         btnPlus.Left = btnMargin + btnMinus.Width + trbSize.Width
 
         'フォームの位置設定
-        Dim left As Integer = 30
+        Dim left As Integer = owner.Left + 30
         ' Puts the popup's bottom 30 px above the owner's bottom edge.
         Dim top As Integer = owner.Top + owner.Height - 30 - Me.Height
         Me.Location = New Point(left, top)
