@@ -596,7 +596,7 @@ Public Class velrovikStartMenu
             For Each filePath As String In folderPathList
                 System.IO.File.Delete(filePath)
             Next
-            System.IO.Directory.Delete(backupFolder)
+            System.IO.Directory.Delete(backupFolder, True)
         End If
     End Sub
 
