@@ -47,11 +47,11 @@ Public Class Q1_01
         Dim destFile2 As String = Path.Combine(resourcesPath, "パン.jpg")
         Dim destFile3 As String = Path.Combine(resourcesPath, "餃子.jpg")
 
-        ' Copies from the resources folder into the study folder. File.Copy does not
-        ' overwrite, so it throws if earlier copies were not removed.
-        File.Copy(destFile1, srcFile1)
-        File.Copy(destFile2, srcFile2)
-        File.Copy(destFile3, srcFile3)
+        ' Copies from the resources folder into the study folder, replacing copies left from
+        ' an earlier run.
+        File.Copy(destFile1, srcFile1, True)
+        File.Copy(destFile2, srcFile2, True)
+        File.Copy(destFile3, srcFile3, True)
 
 
     End Sub

@@ -47,11 +47,10 @@ Public Class Q1_03
         Dim destFile2 As String = Path.Combine(resourcesPath, "パン.jpg")
         Dim destFile3 As String = Path.Combine(resourcesPath, "餃子.jpg")
 
-        ' File.Copy does not overwrite, so leftover copies in the study folder make this
-        ' throw.
-        File.Copy(destFile1, srcFile1)
-        File.Copy(destFile2, srcFile2)
-        File.Copy(destFile3, srcFile3)
+        ' Copies left in the study folder from an earlier run are replaced.
+        File.Copy(destFile1, srcFile1, True)
+        File.Copy(destFile2, srcFile2, True)
+        File.Copy(destFile3, srcFile3, True)
 
 
     End Sub

@@ -26,9 +26,8 @@ Public Class Q2_19
 
         Dim saveFile As String = IO.Path.Combine(saveFolder, "海.jpg")
         Dim copyFile As String = IO.Path.Combine(resourceFolder, "海.jpg")
-        ' Copy does not overwrite, so the file must not already be in the study folder.
-        ' AfterProject deletes it to keep that true.
-        IO.File.Copy(copyFile, saveFile)
+        ' A picture left from an earlier run is replaced. AfterProject deletes it.
+        IO.File.Copy(copyFile, saveFile, True)
 
     End Sub
 

@@ -34,7 +34,7 @@ Public Class Q3_19
         Dim sourceImageFile As String = System.IO.Path.Combine(studyFolderPath, imageFilePath)
         Dim copyImageFile As String = System.IO.Path.Combine(sourceResourceFolder, imageFilePath)
 
-        System.IO.File.Copy(copyImageFile, sourceImageFile)
+        System.IO.File.Copy(copyImageFile, sourceImageFile, True)
 
 
     End Sub

@@ -35,7 +35,7 @@ Public Class Q3_21
         Dim sourceImageFile As String = System.IO.Path.Combine(studyFolderPath, imageFilePath)
         Dim copyImageFile As String = System.IO.Path.Combine(sourceResourceFolder, imageFilePath)
 
-        System.IO.File.Copy(copyImageFile, sourceImageFile)
+        System.IO.File.Copy(copyImageFile, sourceImageFile, True)
 
 
     End Sub

@@ -103,9 +103,8 @@ Public Class Q3_24
         destfile = Path.Combine(desktop, "マーク.gif")
         srcfile = Path.Combine(resourcepath, "マーク.gif")
 
-        ' File.Copy does not overwrite, so a leftover image throws here; AfterProject deletes it
-        ' under the same isTask condition.
-        File.Copy(srcfile, destfile)
+        ' A leftover image is replaced; AfterProject deletes it under the same isTask condition.
+        File.Copy(srcfile, destfile, True)
     End Sub
 
     ''' <summary>

@@ -53,9 +53,8 @@ Public Class Q3_26
             Dim destfile As String = Path.Combine(desktop, "マーク.gif")
             Dim srcfile As String = Path.Combine(resourcepath, "マーク.gif")
 
-            ' File.Copy does not overwrite, so a leftover image throws here; AfterProject deletes
-            ' it under the same condition.
-            File.Copy(srcfile, destfile)
+            ' A leftover image is replaced; AfterProject deletes it under the same condition.
+            File.Copy(srcfile, destfile, True)
         End With
     End Sub
 
