@@ -43,7 +43,7 @@ Partial Public Class Q2Base
         If _ExamQuest.QuestNo >= 1 And _ExamQuest.QuestNo < 7 Then
             Proj01_BeforeProject()
         ElseIf _ExamQuest.QuestNo >= 7 And _ExamQuest.QuestNo < 12 Then
-            Proj01201805_BeforeProject()
+            Proj02_BeforeProject()
         ElseIf _ExamQuest.QuestNo >= 12 And _ExamQuest.QuestNo < 18 Then
             Proj03_BeforeProject()
         ElseIf _ExamQuest.QuestNo >= 18 And _ExamQuest.QuestNo < 24 Then
