@@ -201,12 +201,16 @@ Public Class Q5_30
                     Dim sw As New StreamWriter(Path.Combine(backupPath, strInsertedTextMark1), False, System.Text.Encoding.GetEncoding("shift_jis"))
                     sw.Write(CStr(_Word.App.Options.InsertedTextMark))
                     sw.Close()
+                ElseIf File.Exists(Path.Combine(backupPath, "S5P7_ViewOptionsItem1.txt")) Then
+                    File.Delete(Path.Combine(backupPath, "S5P7_ViewOptionsItem1.txt"))
                 End If
                 If Not (_Word.App.Options.InsertedTextColor = -1) Then
                     Dim strInsertedTextColor2 As String = "S5P7_ViewOptionsItem2.txt"
                     Dim sw As New StreamWriter(Path.Combine(backupPath, strInsertedTextColor2), False, System.Text.Encoding.GetEncoding("shift_jis"))
                     sw.Write(CStr(_Word.App.Options.InsertedTextColor))
                     sw.Close()
+                ElseIf File.Exists(Path.Combine(backupPath, "S5P7_ViewOptionsItem2.txt")) Then
+                    File.Delete(Path.Combine(backupPath, "S5P7_ViewOptionsItem2.txt"))
                 End If
             End If
         Catch ex As Exception
