@@ -81,6 +81,8 @@ Public Class Q2_17
             sw.Write(CStr(App.Options.DeletedTextMark))
             '閉じる
             sw.Close()
+        ElseIf Not velrovikStartMenu.Exam.ExamExit_Click AndAlso IO.File.Exists(IO.Path.Combine(backupFolder, "S2P3_ViewOptionsItem1.txt")) Then
+            IO.File.Delete(IO.Path.Combine(backupFolder, "S2P3_ViewOptionsItem1.txt"))
         End If
 
         ''次に影響を与えないように戻す
@@ -142,6 +144,8 @@ Public Class Q2_17
                         sw.Close()
 
 
+                    ElseIf IO.File.Exists(IO.Path.Combine(backupFolder, "S2P3_ViewOptionsItem1.txt")) Then
+                        IO.File.Delete(IO.Path.Combine(backupFolder, "S2P3_ViewOptionsItem1.txt"))
                     End If
                 End If
 

@@ -230,6 +230,8 @@ Public Class Q3_28
                     Dim objWriter1 As New System.IO.StreamWriter(System.IO.Path.Combine(BackupFolder, ViewOptionsItem1Filename), False, System.Text.Encoding.GetEncoding("shift_jis"))
                     objWriter1.Write(CStr(_Word.App.Options.RevisedPropertiesMark))
                     objWriter1.Close()
+                ElseIf IO.File.Exists(IO.Path.Combine(BackupFolder, "S3P6_ViewOptionsItem1.txt")) Then
+                    IO.File.Delete(IO.Path.Combine(BackupFolder, "S3P6_ViewOptionsItem1.txt"))
                 End If
 
                 If _Word.App.Options.RevisedPropertiesColor <> WdColorIndex.wdByAuthor Then
@@ -238,6 +240,8 @@ Public Class Q3_28
                     Dim objWriter2 As New System.IO.StreamWriter(System.IO.Path.Combine(BackupFolder, ViewOptionsItem2Filename), False, System.Text.Encoding.GetEncoding("shift_jis"))
                     objWriter2.Write(CStr(_Word.App.Options.RevisedPropertiesColor))
                     objWriter2.Close()
+                ElseIf IO.File.Exists(IO.Path.Combine(BackupFolder, "S3P6_ViewOptionsItem2.txt")) Then
+                    IO.File.Delete(IO.Path.Combine(BackupFolder, "S3P6_ViewOptionsItem2.txt"))
                 End If
             End If
 
