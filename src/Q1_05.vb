@@ -16,8 +16,7 @@ Public Class Q1_05
         End If
         ' Bactからタスク　ウィンドウを表示させない
         With _Word.App
-            ' The pane is chosen by the raw value 18 cast to WdTaskPanes, not by a named member.
-            .TaskPanes(CType(18, Word.WdTaskPanes)).Visible = False
+            .TaskPanes(Word.WdTaskPanes.wdTaskPaneNav).Visible = False
             ' Word2013の場合は動かす
             .ActiveWindow.View.Type = Word.WdViewType.wdPrintView
             .ActiveWindow.View.RevisionsBalloonSide = Word.WdRevisionsBalloonMargin.wdRightMargin    '右側の余白に吹き出しを表示する

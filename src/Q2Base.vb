@@ -29,7 +29,7 @@ Partial Public Class Q2Base
     ''' margin, then runs the setup for the project that QuestNo falls in.
     ''' </summary>
     Public Overrides Sub BeforeProject(isTask As Boolean)
-        Dim objTaskPane As Word.TaskPane = _Word.App.TaskPanes(18)
+        Dim objTaskPane As Word.TaskPane = _Word.App.TaskPanes(Word.WdTaskPanes.wdTaskPaneNav)
         objTaskPane.Visible = False
 
         _Word.App.ActiveWindow.View.Type = Word.WdViewType.wdPrintView

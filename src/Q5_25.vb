@@ -53,9 +53,9 @@ Public Class Q5_25
             Dim Opts As Word.Options = App.Options
             Opts.InsertedTextMark = Word.WdInsertedTextMark.wdInsertedTextMarkBold
             Opts.InsertedTextColor = Word.WdColorIndex.wdByAuthor
-            Opts.DeletedTextMark = 1
+            Opts.DeletedTextMark = Word.WdDeletedTextMark.wdDeletedTextMarkStrikeThrough
             Opts.DeletedTextColor = Word.WdColorIndex.wdByAuthor
-            Opts.RevisedPropertiesMark = 0
+            Opts.RevisedPropertiesMark = Word.WdRevisedPropertiesMark.wdRevisedPropertiesMarkNone
             Opts.RevisedPropertiesColor = Word.WdColorIndex.wdByAuthor
         end if
 
@@ -73,9 +73,9 @@ Public Class Q5_25
             Dim Opts As Word.Options = App.Options
             If Not System.IO.File.Exists(sMOS_vbaItem1Path) Then Opts.InsertedTextMark = Word.WdInsertedTextMark.wdInsertedTextMarkBold
             Opts.InsertedTextColor = Word.WdColorIndex.wdByAuthor
-            Opts.DeletedTextMark = 1
+            Opts.DeletedTextMark = Word.WdDeletedTextMark.wdDeletedTextMarkStrikeThrough
             Opts.DeletedTextColor = Word.WdColorIndex.wdByAuthor
-            Opts.RevisedPropertiesMark = 0
+            Opts.RevisedPropertiesMark = Word.WdRevisedPropertiesMark.wdRevisedPropertiesMarkNone
             Opts.RevisedPropertiesColor = Word.WdColorIndex.wdByAuthor
         End If
 
@@ -121,9 +121,9 @@ Public Class Q5_25
         Dim Opts As Word.Options = App.Options
         Opts.InsertedTextMark = Word.WdInsertedTextMark.wdInsertedTextMarkBold
         Opts.InsertedTextColor = Word.WdColorIndex.wdByAuthor
-        Opts.DeletedTextMark = 1
+        Opts.DeletedTextMark = Word.WdDeletedTextMark.wdDeletedTextMarkStrikeThrough
         Opts.DeletedTextColor = Word.WdColorIndex.wdByAuthor
-        Opts.RevisedPropertiesMark = 0
+        Opts.RevisedPropertiesMark = Word.WdRevisedPropertiesMark.wdRevisedPropertiesMarkNone
         Opts.RevisedPropertiesColor = Word.WdColorIndex.wdByAuthor
 
         App.ActiveWindow.View.RevisionsFilter.Markup = Word.WdRevisionsMarkup.wdRevisionsMarkupSimple '　変更履歴を解除

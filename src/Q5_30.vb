@@ -120,8 +120,7 @@ Public Class Q5_30
                 ElseIf File.Exists(Path.Combine(backupPath, "S5P7_ViewOptionsItem1.txt")) Then
                     File.Delete(Path.Combine(backupPath, "S5P7_ViewOptionsItem1.txt"))
                 End If
-                ' -1 is wdByAuthor, the default colour set below.
-                If Not (_Word.App.Options.InsertedTextColor = -1) Then
+                If Not (_Word.App.Options.InsertedTextColor = Word.WdColorIndex.wdByAuthor) Then
                     Dim strInsertedTextColor2 As String = "S5P7_ViewOptionsItem2.txt"
                     Dim sw As New StreamWriter(Path.Combine(backupPath, strInsertedTextColor2), False, System.Text.Encoding.GetEncoding("shift_jis"))
                     sw.Write(CStr(_Word.App.Options.InsertedTextColor))
@@ -204,7 +203,7 @@ Public Class Q5_30
                 ElseIf File.Exists(Path.Combine(backupPath, "S5P7_ViewOptionsItem1.txt")) Then
                     File.Delete(Path.Combine(backupPath, "S5P7_ViewOptionsItem1.txt"))
                 End If
-                If Not (_Word.App.Options.InsertedTextColor = -1) Then
+                If Not (_Word.App.Options.InsertedTextColor = Word.WdColorIndex.wdByAuthor) Then
                     Dim strInsertedTextColor2 As String = "S5P7_ViewOptionsItem2.txt"
                     Dim sw As New StreamWriter(Path.Combine(backupPath, strInsertedTextColor2), False, System.Text.Encoding.GetEncoding("shift_jis"))
                     sw.Write(CStr(_Word.App.Options.InsertedTextColor))
