@@ -61,8 +61,8 @@ Partial Public Class Q2Base
     ''' </summary>
     Public Overrides Sub BeforeClose()
         If _ExamQuest.QuestNo = 35 Then
-            _Word.App.CommandBars.Item("Alt Text").Visible = False 'bug 2020/12/28 -S
-            _Word.App.CommandBars.Item("Accessibility Checker").Visible = False 'bug 2020/12/28 -E
+            _Word.App.CommandBars.Item("Alt Text").Visible = False
+            _Word.App.CommandBars.Item("Accessibility Checker").Visible = False
         End If
         ' Failures while writing the backup are swallowed, so closing the question never fails
         ' because of them.
@@ -114,7 +114,6 @@ Partial Public Class Q2Base
     ''' </summary>
     Public Sub Proj03_BeforeProject()
         Dim objDocument As Word.Document = _Word.App.ActiveDocument
-        '-BUG1199-
         Dim strFolderPath = IO.Path.Combine(clsMosBase.GetHistoyFolderPath(), "settingBackup")
         Dim strSubFolderPath As String = IO.Path.Combine(strFolderPath, _Form.timeStr)
 

@@ -29,7 +29,6 @@ Public Class Q3_01
                     bInPoseMain = True
                 End If
 
-                'J-29899
                 If bInPoseMain = False Then
                     '前提の段落がすべて行間12pt
                     objResult.AddResult(objParaColl.Item(iCnt).LineSpacing = 12)
@@ -37,7 +36,6 @@ Public Class Q3_01
 
                 If bInPoseMain And bLastPara = False Then
                     '本編の段落がすべて行間18pt
-                    'J-29899
                     objResult.AddResult(objParaColl.Item(iCnt).LineSpacing = 18)
                 End If
 

@@ -17,7 +17,6 @@ Public Class Q3_06
             Dim iParagraphsCount As Integer = objParagraphs.Count
             For iCnt As Integer = 1 To iParagraphsCount
                 Dim strParaText As String = objParagraphs.Item(iCnt).Range.Text
-                'J-29899.xls
                 If iNumberOfRevision = 1 And strParaText.StartsWith("「話せるようになりたいな」") Then
                     objResult.AddResult(objParagraphs.Item(iCnt).Range.Revisions.Count = 0)
                     objResult.AddResult(typCheckRevision = WdRevisionType.wdRevisionParagraphProperty)

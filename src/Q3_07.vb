@@ -13,7 +13,6 @@ Public Class Q3_07
             Dim nParagraphsCount As Integer = objParagraphs.Count
             For iCnt As Integer = 1 To nParagraphsCount
                 Dim strText As String = objParagraphs.Item(iCnt).Range.Text
-                'J-29899.xls
                 If strText.StartsWith("最初はついつい入れ込んで、") Then
                     ' The checks apply to every paragraph starting with this text. Bold = 0 means
                     ' no character in the range is bold. The font name must match exactly.

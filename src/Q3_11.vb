@@ -15,7 +15,6 @@ Public Class Q3_11
             Dim iParagraphsCount As Integer = objParagraphs.Count
             For iCnt As Integer = 1 To iParagraphsCount
                 Dim strParaText As String = objParagraphs.Item(iCnt).Range.Text
-                'J-29899.xls
 
                 If strParaText.IndexOf(strTargetText) <> -1 Then
                     ' A paragraph counts once however many times the text appears in it. Exactly 6
