@@ -783,7 +783,7 @@ Public Class velrovikResult
 
         '   試験結果履歴　一覧
 
-        Dim CsvHoge As String = ""
+        Dim CsvHeader As String = ""
 
         Dim CsvLine1 As String = ""
         Dim CsvLine4 As String = ""
@@ -887,7 +887,7 @@ Public Class velrovikResult
 
             CsvLine1 = CsvLine1 & "名前,正答率（総合）,試験科目,試験レベル,試験回,実施日,試験時間,再挑戦時間,試験時間をカウントしない,試験中に採点する,試験中に解答アニメを見る"
 
-            CsvHoge = CsvHoge & CsvLine1 & CsvLine4 & CsvLine5
+            CsvHeader = CsvHeader & CsvLine1 & CsvLine4 & CsvLine5
 
             Dim ExamTimeStr As String = examTime
             Dim RetryTimeStr As String = replayTime
