@@ -42,7 +42,6 @@ Public Class dlgMessage
         Do While pnlFooter.Controls.Count > 0
             pnlFooter.Controls(0).Dispose()
         Loop
-        pnlFooter.Controls.Clear()
         pnlFooter.Controls.AddRange(btns)
         Return _ShowDialog(text, icon)
     End Function
@@ -94,7 +93,6 @@ Public Class dlgMessage
         Do While pnlFooter.Controls.Count > 0
             pnlFooter.Controls(0).Dispose()
         Loop
-        pnlFooter.Controls.Clear()
         pnlFooter.Controls.AddRange(btns)
         Return _ShowDialog(text, icon)
     End Function
