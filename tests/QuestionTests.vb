@@ -76,7 +76,7 @@ Public Class QuestionTests
     <Fact>
     Public Sub RevisionMarkChosenInAProjectIsBackWhenItStartsAgain()
         ' The exam the start menu holds while the exam bar runs.
-        Dim forms As Object = GetType(clsMos).Assembly.GetType("MOS2019.My.MyProject").GetProperty("Forms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Dim forms As Object = MyForms()
         CType(forms.GetType().GetProperty("velrovikStartMenu").GetValue(forms), velrovikStartMenu).Exam = New clsExam()
         Directory.CreateDirectory(Path.Combine(clsMosBase.GetHistoyFolderPath(), "backup"))
         Dim filePath As String = WriteDocument("mogi3-project6.docx", "<p>ホリスガーデン緑ヶ丘販売開始</p>")

@@ -34,12 +34,19 @@ Public Module WordTestSupport
         ' Mono の VB ランタイムは MOS2019 から呼ばれた CreateObject の ProgId を探すときに MOS2019.exe の型を
         ' 調べ、それ以後は WPF を持つフォームの型が読めないため My.Forms を作れなくなる。プログラムでは
         ' Word の起動前に My.Forms ができているので、ここでも先に作っておく。
-        GetType(clsMos).Assembly.GetType("MOS2019.My.MyProject").GetProperty("Forms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        MyForms()
 
         Dim word As clsWordWindow = Activator.CreateInstance(clsMos.GetOfficeType())
         word.OpenOffice(StudyFolderPath(), False)
         Assert.True(word.OpenFile(filePath))
         Return word
+    End Function
+
+    ''' <summary>
+    ''' プログラムの My.Forms（既定のフォームのインスタンス。Friend なのでリフレクションで取る）
+    ''' </summary>
+    Public Function MyForms() As Object
+        Return GetType(clsMos).Assembly.GetType("MOS2019.My.MyProject").GetProperty("Forms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
     End Function
 
     ''' <summary>
