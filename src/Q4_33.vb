@@ -45,7 +45,7 @@ Public Class Q4_33
                     'セル数　279
                     If objTbl.Range.Cells.Count = 279 Then
                         ' 項目名セルへのテキスト入力なし
-                        result.AddResult(objTbl.Range.Text = "")
+                        result.AddResult(objTbl.Range.Text.Replace(vbCr & Chr(7), "") = "")
                     End If
                     '説明文「○」は空室あり、「－」は予約済みのため空室なしです。の後に表
                     intBottom = objDoc.Range.Text.IndexOf("「○」は空室あり、「－」は予約済みのため空室なしです。")

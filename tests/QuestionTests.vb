@@ -32,6 +32,10 @@ Public Class QuestionTests
         Dim titleRow As String = "<table><tr{0}><tc>おすすめ物件①</tc></tr><tr><tc>所在地</tc></tr></table><p/>"
         Assert.Equal(clsResult.ResultTypes.Right, GradeDocument(5, 15, String.Format(titleRow, " HeadingFormat=""-1""")))
         Assert.Equal(clsResult.ResultTypes.Miss, GradeDocument(5, 15, String.Format(titleRow, "")))
+        ' An empty 31 x 9 table after the explanation: its text holds only end-of-cell and end-of-row marks.
+        Dim emptyRow As String = "<tr><tc Width=""15.25""/><tc Width=""17.7""/>" & String.Concat(Enumerable.Repeat("<tc Width=""15.25""/>", 29)) & "</tr>"
+        Dim roomTable As String = "<p>「○」は空室あり、「－」は予約済みのため空室なしです。</p><table>" & String.Concat(Enumerable.Repeat(emptyRow, 9)) & "</table><p/>"
+        Assert.Equal(clsResult.ResultTypes.Right, GradeDocument(4, 33, roomTable))
     End Sub
 
     <Fact>
