@@ -14,7 +14,7 @@ Public Class Q3_20
             For Each cmt In doc.Comments
                 result.AddResult(cmt.Done = False)
                 result.AddResult(cmt.Range.Text = "保護者説明会の実施を検討してください。")
-                result.AddResult(cmt.Scope.Text = "■申し込みについて" Or cmt.Range.Text = "申し込みについて")
+                result.AddResult(cmt.Scope.Text = "■申し込みについて" Or cmt.Scope.Text = "申し込みについて")
             Next
             ' 設問対象範囲以外に作成されてしまった場合、その要素の存在検出ができない
             ' クエストチェックを格納しておくと文書内の個数を確認できるため、要素の消失を確認できるが、

@@ -45,6 +45,8 @@ Public Class QuestionTests
         Assert.Equal(clsResult.ResultTypes.Right, GradeDocument(1, 13, rightBody))
         Dim wrongBody As String = "<p>1．コース</p><p>&#12;</p><p>●基礎コース</p><p>2．費用</p><p>受講料は月謝制です。</p>"
         Assert.Equal(clsResult.ResultTypes.Miss, GradeDocument(1, 13, wrongBody))
+        ' A comment on the heading's words without its leading mark.
+        Assert.Equal(clsResult.ResultTypes.Right, GradeDocument(3, 20, "<p>■<comment Text=""保護者説明会の実施を検討してください。"">申し込みについて</comment></p>"))
     End Sub
 
     <Fact>
