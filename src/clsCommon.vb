@@ -908,13 +908,16 @@ Public Class clsCommon
                     If nameProp IsNot Nothing Then
                         Dim logger As log4net.ILog = log4net.LogManager.GetLogger("LC01")
                         logger.Debug("ctl:" & nameProp.GetValue(ctl, Nothing).ToString)
-                        ' Returning here also skips the recursive call at the end of the loop, so
-                        ' the children of an excluded control keep their fonts too. A control
-                        ' without a Name property is never excluded.
+                        ' Returning here also skips the recursive call below, so the children of
+                        ' an excluded control keep their fonts too. A control without a Name
+                        ' property is never excluded.
                         If (Not (ignoreList Is Nothing)) AndAlso ignoreList.Contains(nameProp.GetValue(ctl, Nothing).ToString) Then
                             Continue For
                         End If
                     End If
+
+                    ' Children first: one that inherits this control's font must read it before it is scaled.
+                    AdjustFontSize(adjustLv, ctl, ignoreList)
 
                     ' ボタン用にフォントサイズの調整を行う
                     If ctl.GetType.Name = "Button" Then
@@ -928,7 +931,6 @@ Public Class clsCommon
                     End If
                 End If
             End If
-            AdjustFontSize(adjustLv, ctl, ignoreList)
         Next
     End Sub
 
